@@ -10,7 +10,7 @@ Partial Public Class Form1
 
     Dim commonstartmenuPath$
     Dim SleepRefresh1%
-    Dim sl%, sp%
+    Dim sl%
 
 #Region "RegClean"
 

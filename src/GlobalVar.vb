@@ -1,0 +1,102 @@
+''' <summary>
+''' Program-wide state shared by the forms: the settings read from Data\Config.set, the command
+''' line, the language tables and the flags the scans and the one-click mode pass between forms.
+''' </summary>
+Module GlobalVar
+    '---Settings (index -> Config.set section/key, see GetSettings)
+    Public SettingAPP(110) As String
+    Public JAppCMD() As String = New String() {}
+    Public ScheduleMode As Boolean
+    Public rbdCmd As Boolean
+    Public UserCMDMode As Boolean
+    Public UserEnterCMDTimeToDel As Boolean
+    Public MaxMain As Boolean
+    Public ErrLShow As Boolean
+
+    '---Look of the scan buttons
+    Public BtnNormal As Image
+    Public BtnMove As Image
+    Public BtnIcon As Image
+    Public BtnFontColor As Color = Color.Black
+
+    '---Disk cleaner built-in file types and their checks ("1"/"0")
+    Public ScanFileTypeList() As String = New String() {"*.tmp", "*.temp", "*._mp", "*.log", "*.gid", "*.chk", "*.old", "*.bak"}
+    Public ScanFileTypeCheck() As String = New String() {"1", "1", "1", "1", "1", "1", "1", "1"}
+    Public ScanDiskList() As String
+    Public ScanHistoryList(34) As String
+    Public ScanHistoryCheck(34) As String
+
+    '---Registration state of an unregistered copy
+    Public jb7() As String = New String() {"", "", "", ""}
+    Public BackupTyped As Double
+    Public AutoScanPatchN As Integer
+
+    '---Files and folders
+    Public ConfPatch As String = "Data\Config.set"
+    Public LPatch As String
+    Public vBackUPpath As String = ""
+    Public CountCore As Integer = 1
+
+    '---Languages
+    Public LanguageBD(450) As String
+    Public LanguageAPP(46) As String
+    Public CurLang As String = "English [Default]"
+    Public LangPath As String
+    Public LanguageList() As String
+
+    '---Ignore lists
+    Public CurentIgnoreType As Integer
+    Public IgnoreListReg() As String
+    Public IgnRemDrvs As Integer
+    Public IgnLogFPATH As Integer
+    Public IgnWFullPath As Integer
+
+    '---One-click mode
+    Public templbl As String = ""
+    Public CurAutoOperation As Integer
+    Public AutoScanOk As Integer
+    Public AutoScanStopUser As Integer
+    Public NoFoundAll As Integer
+    Public NeedRescanReg As Integer
+    Public NumRescan As Integer
+    Public TimeToDel As Integer
+    Public ListNotChangeIfLoad As Integer
+    Public saveBackUpinOneF As Integer
+    Public PathForOneBackF As String = ""
+    Public ScanDRvOneC As Boolean
+    Public SelSettingMenu As Integer
+    Public PrevSelItem As Integer
+
+    '---Disk cleaner
+    Public DiskClrAllSelSize As Double
+    Public StopDelFile As Integer
+    Public StopSearchFS As Integer
+    Public StopIEsEARCH As Integer
+
+    '---Updates
+    Public ShowUPDwindow As Integer
+    Public FormUPDloadType As Integer
+    Public CheckAutoUPDLastVer As Integer
+    Public CheckAutoUPDLastFile As Integer
+    Public OneUPDAppDB As Boolean
+    Public RefreshListAfrerUPD As Boolean
+
+    '---Guards whose setters the first commit lacks: the state of an unmodified, unregistered copy
+    Public XPsizeW As Integer = 1
+    Public x7 As String = "1"
+    Public q9 As String = "system"
+    Public testDatas As Integer
+    Public xx As Integer
+    Public DefSV As String = ""
+    Public Strs() As String
+    Public dds As Random
+    Public ss As Object
+    Public CurUserSid As String = ""
+End Module
+
+Module Language
+    ''' <summary>Fills LanguageList with the built-in English and the .lng files of a folder.</summary>
+    Public Sub GetLanguage(ByVal sFolder As String)
+        Throw New NotImplementedException()
+    End Sub
+End Module
