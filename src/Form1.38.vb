@@ -45,8 +45,4 @@ Partial Public Class Form1
     Public Sub AdaptControls(ByVal bSettings As Boolean)
         Throw New NotImplementedException()
     End Sub
-
-    Public Sub GetSettings()
-        Throw New NotImplementedException()
-    End Sub
 End Class
