@@ -174,6 +174,7 @@ Partial Public Class Form14
                 ' Each ScanDiskList entry has the form "key|checked|text". The Tag keeps the key
                 ' plus the entry's position in the list. For example, "X|1|Name" at position 3
                 ' gives Tag "X|3" and a checked node.
+                If ScanDiskList Is Nothing Then GetScanDiskList()
                 sAPP = Split(ScanDiskList(0), "|")
                 TreeView1.Nodes.Add("soft", sAPP(2))
                 TreeView1.Nodes(0).Tag = sAPP(0) & "|0"
