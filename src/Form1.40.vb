@@ -42,7 +42,7 @@ Partial Public Class Form1
     ''' data (ScanDiskList(0) and the settings tree) and the checked drives (ScanDiskList(1) and
     ''' the entries from 2 on) searched for the checked file types.
     ''' </summary>
-    Private Sub StartDiskCScans()
+    Friend Sub StartDiskCScans()
         If DiskCleanScannStatus = 1 Then
             DiskCleanScannStatus = 0
             StopFingFileAndFolder()
