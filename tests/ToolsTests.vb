@@ -1,0 +1,98 @@
+''' <summary>Registry search (Form15), registry backup (Form12), update check (Form13), registration (Form10, Form17).</summary>
+Public Class ToolsTests
+
+    Private Const TestKey As String = "Software\JCTest_tools"
+
+    Private Function MakeKey(ByVal sName As String) As RegistryKey
+        Registry.CurrentUser.DeleteSubKeyTree(TestKey & "\" & sName, False)
+        Return Registry.CurrentUser.CreateSubKey(TestKey & "\" & sName)
+    End Function
+
+    Private Sub DropKey(ByVal sName As String)
+        Registry.CurrentUser.DeleteSubKeyTree(TestKey & "\" & sName, False)
+    End Sub
+
+    ''' <summary>Runs a search in Form15 over HKEY_CURRENT_USER and returns its rows as "key|name|data".</summary>
+    Private Function Search(ByVal f As Form15, ByVal sFind As String, ByVal bWhole As Boolean) As List(Of String)
+        f.ComboBox1.Text = sFind
+        f.ComboBox5.SelectedIndex = 2
+        f.CheckBox4.Checked = bWhole
+        f.StartSearch()
+        ' Mono's registry keeps key names in lower case.
+        Return f.ListView6.Items.Cast(Of ListViewItem).Select(Function(i) LCase(i.Text) & "|" & i.SubItems(1).Text & "|" & i.SubItems(2).Text).ToList
+    End Function
+
+    <Fact>
+    Public Sub SearchListsKeyNameValueNameAndDataOnce()
+        Dim k = MakeKey("S1")
+        k.CreateSubKey("a_qzplant7_key").Close()
+        k.SetValue("qzplant7name", "x")
+        k.SetValue("other", "has qzplant7 inside")
+        k.Close()
+        Try
+            UiThread.Run(Sub()
+                             Using f As New Form15
+                                 Dim Rows = Search(f, "qzplant7", False)
+                                 Dim Root = LCase("HKEY_CURRENT_USER\" & TestKey & "\S1")
+                                 Assert.Equal(3, Rows.Count)
+                                 Assert.Contains(Root & "\a_qzplant7_key||", Rows)
+                                 Assert.Contains(Root & "|qzplant7name|x", Rows)
+                                 Assert.Contains(Root & "|other|has qzplant7 inside", Rows)
+                             End Using
+                         End Sub)
+        Finally
+            DropKey("S1")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub WholeWordSearchSkipsPartsOfWords()
+        Dim k = MakeKey("S2")
+        k.SetValue("v1", "word qzwhole9 here")
+        k.SetValue("v2", "qzwhole9more")
+        k.Close()
+        Try
+            UiThread.Run(Sub()
+                             Using f As New Form15
+                                 Assert.Equal(2, Search(f, "qzwhole9", False).Count)
+                                 Dim Rows = Search(f, "qzwhole9", True)
+                                 Assert.Equal({LCase("HKEY_CURRENT_USER\" & TestKey & "\S2") & "|v1|word qzwhole9 here"}, Rows.ToArray)
+                             End Using
+                         End Sub)
+        Finally
+            DropKey("S2")
+        End Try
+    End Sub
+
+    <Fact(Skip:="waits for Module1's backup helpers")>
+    Public Sub DeletingACheckedHitLeavesABackup()
+        Dim k = MakeKey("S3")
+        k.SetValue("qzdel5", "gone soon")
+        k.SetValue("keep", "stays")
+        k.Close()
+        Try
+            UiThread.Run(Sub()
+                             Using f As New Form15
+                                 Assert.Equal(1, Search(f, "qzdel5", False).Count)
+                                 f.ListView6.Items(0).Checked = True
+                                 Dim sFile = f.DeleteChecked()
+                                 Try
+                                     Assert.Equal(0, f.ListView6.Items.Count)
+                                     Assert.True(File.Exists(sFile))
+                                     Assert.StartsWith("Search In Registry", Path.GetFileName(sFile))
+                                     Assert.Contains("qzdel5", File.ReadAllText(sFile))
+                                 Finally
+                                     File.Delete(sFile)
+                                 End Try
+                             End Using
+                         End Sub)
+            Using k2 = Registry.CurrentUser.OpenSubKey(TestKey & "\S3")
+                Assert.Null(k2.GetValue("qzdel5"))
+                Assert.Equal("stays", k2.GetValue("keep"))
+            End Using
+        Finally
+            DropKey("S3")
+        End Try
+    End Sub
+
+End Class
