@@ -95,4 +95,41 @@ Public Class ToolsTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub RegBackupRestoreBringsADeletedValueBack()
+        Dim k = MakeKey("B1")
+        k.SetValue("name", "text ""quoted"" \ here")
+        k.SetValue("num", -2, RegistryValueKind.DWord)
+        k.SetValue("multi", New String() {"a", "b"})
+        k.Close()
+        Try
+            UiThread.Run(Sub()
+                             Using f As New Form12
+                                 f.RadioButton2.Checked = True
+                                 f.RadioButton4.Checked = True
+                                 f.TextBox1.Text = "HKEY_CURRENT_USER\" & TestKey & "\B1"
+                                 Dim sDir = f.CreateBackup()
+                                 Try
+                                     Assert.Contains("""num""=dword:fffffffe", File.ReadAllText(sDir & "\Backup.reg"))
+                                     Registry.CurrentUser.DeleteSubKeyTree(TestKey & "\B1")
+                                     f.PrepareRestore(sDir)
+                                     Module1.RBcopleate = 1
+                                     f.ShowResult()
+                                     Assert.Equal("", Iniwork.sGetINI(AppPath(False) & ConfPatch, "RegBackup", "Restore", ""))
+                                 Finally
+                                     Module1.RBcopleate = 0
+                                     Directory.Delete(sDir, True)
+                                 End Try
+                             End Using
+                         End Sub)
+            Using k2 = Registry.CurrentUser.OpenSubKey(TestKey & "\B1")
+                Assert.Equal("text ""quoted"" \ here", k2.GetValue("name"))
+                Assert.Equal(-2, k2.GetValue("num"))
+                Assert.Equal({"a", "b"}, k2.GetValue("multi"))
+            End Using
+        Finally
+            DropKey("B1")
+        End Try
+    End Sub
+
 End Class
