@@ -97,6 +97,15 @@ End Module
 Module Language
     ''' <summary>Fills LanguageList with the built-in English and the .lng files of a folder.</summary>
     Public Sub GetLanguage(ByVal sFolder As String)
-        Throw New NotImplementedException()
+        Dim l As New List(Of String)
+        l.Add("English [Default]")
+        If IO.Directory.Exists(sFolder) Then
+            Dim f() As String = IO.Directory.GetFiles(sFolder, "*.lng")
+            Array.Sort(f, StringComparer.OrdinalIgnoreCase)
+            For Each s As String In f
+                l.Add(IO.Path.GetFileNameWithoutExtension(s))
+            Next
+        End If
+        LanguageList = l.ToArray
     End Sub
 End Module
