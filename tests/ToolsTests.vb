@@ -64,7 +64,7 @@ Public Class ToolsTests
         End Try
     End Sub
 
-    <Fact(Skip:="waits for Module1's backup helpers")>
+    <Fact>
     Public Sub DeletingACheckedHitLeavesABackup()
         Dim k = MakeKey("S3")
         k.SetValue("qzdel5", "gone soon")
