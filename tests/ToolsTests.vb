@@ -132,4 +132,15 @@ Public Class ToolsTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub OptimizerAnalysisReportsTheFailingWindowsCall()
+        UiThread.Run(Sub()
+                         Using f As New Form11
+                             Assert.False(f.Analyse())
+                             Assert.False(f.Button2.Enabled)
+                             Assert.Contains("kernel32", f.Label3.Text)
+                         End Using
+                     End Sub)
+    End Sub
+
 End Class
