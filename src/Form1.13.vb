@@ -468,12 +468,13 @@ Partial Public Class Form1
                     ' UMt holds the image count right after this thread's last icon was added, so
                     ' subtracting 1 gives that icon's zero-based ImageList index. After a third
                     ' image the count is 3 and the prefix is 2. The middle number is the
-                    ' collection's Count before this Add, minus one.
-                    VirtualLVUninstallM.Add((UMt(TrN) - 1).ToString & text & VirtualLVUninstallM.Count - 1 & text1)
+                    ' collection's Count before this Add, minus one; it is also the entry's key,
+                    ' which Timer2 removes it by.
+                    VirtualLVUninstallM.Add((UMt(TrN) - 1).ToString & text & VirtualLVUninstallM.Count - 1 & text1, CStr(VirtualLVUninstallM.Count - 1))
                 ElseIf icn = 1 Then
-                    VirtualLVUninstallM.Add("0" & text & VirtualLVUninstallM.Count - 1 & text1)
+                    VirtualLVUninstallM.Add("0" & text & VirtualLVUninstallM.Count - 1 & text1, CStr(VirtualLVUninstallM.Count - 1))
                 ElseIf icn = 2 Then
-                    VirtualLVUninstallM.Add("1" & text & VirtualLVUninstallM.Count - 1 & text1)
+                    VirtualLVUninstallM.Add("1" & text & VirtualLVUninstallM.Count - 1 & text1, CStr(VirtualLVUninstallM.Count - 1))
                 End If
             Catch ex As Exception
             End Try

@@ -45,10 +45,10 @@ Partial Public Class Form1
             Me.Label27.Visible = True
             ResizedForm()
             Me.ProgressBar5.Visible = True
-            ' Counts the enabled entries to set the progress maximum. The count is taken from the
-            ' flags as they stand before the group rule in the next loop is applied.
+            ' Counts the enabled entries to set the progress maximum, with the group rule of the
+            ' next loop (from index 15 on, the flag at index 16 counts).
             For d = 0 To UBound(ScanHistoryCheck)
-                If ScanHistoryCheck(d) = "1" Then
+                If ScanHistoryCheck(If(d >= 15, 16, d)) = "1" Then
                     i = i + 1
                 End If
             Next

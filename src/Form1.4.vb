@@ -257,7 +257,7 @@ Partial Public Class Form1
         ProgressBar3.Value = 0
         ProgressBar3.Maximum = GetRegCount(Microsoft.Win32.RegistryHive.LocalMachine, "SOFTWARE\Microsoft\Windows\CurrentVersion\Uninstall", GetCountType.Regkeys) + GetRegCount(Microsoft.Win32.RegistryHive.CurrentUser, "SOFTWARE\Microsoft\Windows\CurrentVersion\Uninstall", GetCountType.Regkeys) + GetRegCount(Microsoft.Win32.RegistryHive.LocalMachine, "Software\Wow6432Node\Microsoft\Windows\CurrentVersion\Uninstall", GetCountType.Regkeys) + GetRegCount(Microsoft.Win32.RegistryHive.CurrentUser, "Software\Wow6432Node\Microsoft\Windows\CurrentVersion\Uninstall", GetCountType.Regkeys)
 
-        Mass = 0
+        Mass2 = 0
         ReDim INSTALERD2(1)
 
         ' Stops a search still running from an earlier call before its object is replaced.
