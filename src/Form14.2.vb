@@ -3,7 +3,7 @@ Partial Public Class Form14
 
     Dim LoadCopleteV As Integer
     Dim IsSlideCng As Integer
-    Dim PageSetIsLoad() As Integer
+    Dim PageSetIsLoad(7) As Integer
 
     Friend WithEvents LinkLabel19 As System.Windows.Forms.LinkLabel
     Friend WithEvents GroupBox6 As System.Windows.Forms.GroupBox

@@ -4,11 +4,11 @@ Partial Public Class Form14
     ''' <summary>
     ''' Default list view styles, indexed by the same element numbers SetWinStyleS takes (0 and 8).
     ''' </summary>
-    Private ListLVDefStyle14() As Integer
+    Private ListLVDefStyle14(10) As Integer
     ''' <summary>
     ''' Entries 0 and 1 are the two status suffixes shown in the schedule page title.
     ''' </summary>
-    Private LngBD() As String
+    Private LngBD(1) As String
 
     Friend WithEvents GroupBox4 As System.Windows.Forms.GroupBox
     Friend WithEvents LinkLabel40 As System.Windows.Forms.LinkLabel

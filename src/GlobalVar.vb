@@ -5,7 +5,7 @@
 Module GlobalVar
     '---Settings (index -> Config.set section/key, see GetSettings)
     Public SettingAPP(110) As String
-    Public JAppCMD() As String = New String() {}
+    Public JAppCMD() As String = Environment.GetCommandLineArgs.Skip(1).ToArray
     Public ScheduleMode As Boolean
     Public rbdCmd As Boolean
     Public UserCMDMode As Boolean
@@ -23,8 +23,13 @@ Module GlobalVar
     Public ScanFileTypeList() As String = New String() {"*.tmp", "*.temp", "*._mp", "*.log", "*.gid", "*.chk", "*.old", "*.bak"}
     Public ScanFileTypeCheck() As String = New String() {"1", "1", "1", "1", "1", "1", "1", "1"}
     Public ScanDiskList() As String
-    Public ScanHistoryList(34) As String
-    Public ScanHistoryCheck(34) As String
+    ' Entries 0–15 each have a line on the history page; 16–34 are listed there as one "Others Software".
+    Public ScanHistoryList() As String = New String() {"Recent Documents", "Open/Save Dialog", "UserAssist", "Wallpaper", "Run Dialog", _
+        "Stream MRU", "Typed Paths", "Management Console", "Internet Explorer", "Media Player", "Paint", "WordPad", "DirectX", _
+        "Microsoft Word", "Microsoft Excel", "Microsoft PowerPoint", "Adobe Reader", "Foxit Reader", "WinZip", "XnView", "Xara Xtreme", _
+        "PowerArchiver", "Adobe Dreamweaver", "Adobe Flash", "Adobe InDesign", "Adobe Fireworks", "Adobe Illustrator", "Adobe Photoshop", _
+        "Adobe Designer", "Ulead PhotoImpact", "RealPlayer", "IconWorkshop", "Visual Studio", "WinRAR", "HyperSnap"}
+    Public ScanHistoryCheck() As String = Enumerable.Repeat("1", 35).ToArray
 
     '---Registration state of an unregistered copy
     Public jb7() As String = New String() {"", "", "", ""}
@@ -41,7 +46,7 @@ Module GlobalVar
     Public LanguageBD(450) As String
     Public LanguageAPP(46) As String
     Public CurLang As String = "English [Default]"
-    Public LangPath As String
+    Public LangPath As String = AppPath(False) & "Data\Language"
     Public LanguageList() As String
 
     '---Ignore lists
