@@ -286,6 +286,12 @@ Module Module1
     ''' </summary>
     Public Function SaveRegBackUP(ByVal sFile As String, ByVal sFullKey As String, ByVal bValue As Boolean, ByVal sName As String, ByVal sData As String, ByVal bFile As Boolean, ByVal iDisabled As Integer) As Boolean
         Try
+            ' A startup-manager record (key "location|date|time|user|") is one line of five
+            ' "‡¦‡"-separated fields, as StartUPRunKeys reads Backup\StartUP Manager.Backup back.
+            If bValue AndAlso sFullKey.IndexOf("|") >= 0 Then
+                IO.File.AppendAllText(sFile, sFullKey & "‡¦‡" & sName & "‡¦‡" & sData & "‡¦‡" & If(bFile, "1", "0") & "‡¦‡" & iDisabled & vbNewLine, System.Text.Encoding.UTF8)
+                Return True
+            End If
             Dim n As Integer = 0
             If IO.File.Exists(sFile) Then
                 For Each l As String In IO.File.ReadAllLines(sFile)
