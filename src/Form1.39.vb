@@ -63,11 +63,14 @@ Partial Public Class Form1
                 For Each oTrigger As Object In oTask.Definition.Triggers
                     If oTrigger.Type = 8 Or oTrigger.Type = 9 Then bBoot = True
                 Next
-                If InitFileEX(CorectStr(sFile)) Then
-                    ImageList5ForSrartUp.Images.Add(Icon.ExtractAssociatedIcon(CorectStr(sFile)).ToBitmap)
-                Else
-                    ImageList5ForSrartUp.Images.Add(ImageList2.Images(0))
-                End If
+                Try
+                    If InitFileEX(CorectStr(sFile)) Then
+                        ImageList5ForSrartUp.Images.Add(Icon.ExtractAssociatedIcon(CorectStr(sFile)).ToBitmap)
+                    Else
+                        ImageList5ForSrartUp.Images.Add(ImageList2.Images(0))
+                    End If
+                Catch ex As Exception
+                End Try
                 Dim Itm As New ListViewItem(CStr(oTask.Name), ImageList5ForSrartUp.Images.Count - 1)
                 Itm.SubItems.Add(If(oTask.Enabled, LanguageBD(235), LanguageBD(236)))
                 Itm.SubItems(1).Tag = sFile

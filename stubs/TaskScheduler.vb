@@ -16,6 +16,7 @@ Namespace Stubs
         End Sub
 
         Public Function GetFolder(ByVal sPath As String) As TaskFolder
+            If String.IsNullOrEmpty(sPath) Then Throw New ArgumentException("The filename, directory name, or volume label syntax is incorrect.")
             Dim f As New TaskFolder(TaskFolder.Norm(sPath))
             If Not System.IO.Directory.Exists(f.DiskPath) Then Throw New System.IO.FileNotFoundException("The system cannot find the file specified.", sPath)
             Return f

@@ -8,6 +8,10 @@ Public Class StartupTests
         End Get
     End Property
 
+    Private Sub Prepare()
+        If LanguageBD(235) = "" Then F.SetLanguage()
+    End Sub
+
     Private Function Row(ByVal sName As String) As ListViewItem
         For Each it As ListViewItem In F.ListView4.Items
             If it.Text = sName Then Return it
@@ -51,6 +55,7 @@ Public Class StartupTests
         Dim sFile = Path.GetTempFileName()
         UiThread.Run(Sub()
                          Try
+                             Prepare()
                              SetRun("JCTest_start_Missing", "C:\JCTest_nowhere\missing.exe /min")
                              SetRun("JCTest_start_Exists", sFile)
                              F.StartUPRunKeys()
@@ -78,6 +83,7 @@ Public Class StartupTests
         Const sData = "C:\JCTest dir\tool.exe -tray ""x y"""
         UiThread.Run(Sub()
                          Try
+                             Prepare()
                              SetRun(sName, sData)
                              F.StartUPRunKeys()
                              SelectOnly(Row(sName))
@@ -112,6 +118,7 @@ Public Class StartupTests
         Const sName = "JCTest_start_Delete"
         UiThread.Run(Sub()
                          Try
+                             Prepare()
                              SetRun(sName, "C:\JCTest\gone.exe")
                              F.StartUPRunKeys()
                              SelectOnly(Row(sName))
@@ -138,6 +145,7 @@ Public Class StartupTests
         svc.GetFolder("\").RegisterTaskDefinition("\JCTest_start\Agent", def, 6, Nothing, Nothing, 3)
         UiThread.Run(Sub()
                          Try
+                             Prepare()
                              F.ToolStripMenuItem13.Checked = False
                              F.StartUPRunKeys()
                              Assert.Null(Row("Agent"))
@@ -166,6 +174,7 @@ Public Class StartupTests
                              F.ToolStripMenuItem13.Checked = False
                              F.ToolStripMenuItem14.Checked = False
                              WTask.DelTask("\JCTest_start\Agent")
+                             Directory.Delete(Path.Combine(WindowsApplication1.Stubs.TaskService.StoreRoot(), "JCTest_start"), True)
                          End Try
                      End Sub)
     End Sub
