@@ -51,7 +51,6 @@ Module WTask
         Try
             Dim oService As Object = TaskService()
             Dim oDef As Object = oService.NewTask(0)
-            oDef.RegistrationInfo.Description = Application.ProductName & " -schedule"
             oDef.RegistrationInfo.Author = My.User.Name
             oDef.Settings.Enabled = True
             Dim oTrigger As Object
