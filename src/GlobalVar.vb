@@ -33,7 +33,7 @@ Module GlobalVar
 
     '---Files and folders
     Public ConfPatch As String = "Data\Config.set"
-    Public LPatch As String
+    Public LPatch As String = AppPath(False) & "Data\License.set"
     Public vBackUPpath As String = ""
     Public CountCore As Integer = 1
 

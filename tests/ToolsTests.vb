@@ -143,4 +143,133 @@ Public Class ToolsTests
                      End Sub)
     End Sub
 
+    ''' <summary>Runs a job with LanguageBD's entries set to "T" and their index, then puts the table back.</summary>
+    Private Sub WithTexts(ByVal Job As Action)
+        Dim Saved = CType(LanguageBD.Clone, String())
+        For i As Integer = 0 To UBound(LanguageBD)
+            LanguageBD(i) = "T" & i
+        Next
+        Try
+            UiThread.Run(Job)
+        Finally
+            Array.Copy(Saved, LanguageBD, Saved.Length)
+        End Try
+    End Sub
+
+    Private Function FreePort() As Integer
+        Dim l As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        l.Start()
+        FreePort = CType(l.LocalEndpoint, Net.IPEndPoint).Port
+        l.Stop()
+    End Function
+
+    ''' <summary>Serves update.ini (and files\*) from a temp folder through the stand-in, the setting pointing at it.</summary>
+    Private Sub WithUpdateSource(ByVal sIni As String, ByVal Job As Action, Optional ByVal bServe As Boolean = True)
+        Dim sDir = Path.Combine(Path.GetTempPath, "JCTest_tools_upd" & FreePort())
+        Directory.CreateDirectory(sDir & "/files/Data")
+        File.WriteAllText(sDir & "/update.ini", sIni)
+        File.WriteAllText(sDir & "/files/Data/JCTest_tools_new.txt", "new file")
+        Dim sUrl = "http://localhost:" & FreePort() & "/jcupd/"
+        Dim Server As New UpdateServer(sUrl, sDir)
+        If bServe Then Server.Start()
+        Iniwork.writeINI(AppPath(False) & ConfPatch, "CheckUPD", "Server", sUrl, False)
+        Try
+            WithTexts(Job)
+        Finally
+            Iniwork.writeINI(AppPath(False) & ConfPatch, "CheckUPD", "Server", "", True)
+            If bServe Then Server.Stop()
+            Directory.Delete(sDir, True)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub UpdateCheckReportsANewerVersionAndDownloadsItsFiles()
+        Dim sLocal = AppPath(False) & "Data\JCTest_tools_new.txt"
+        WithUpdateSource("[Update]" & vbLf & "Version=99.0.0.0" & vbLf & "WhatNew=Faster|Smaller" & vbLf & "[Files]" & vbLf & "0=Data\JCTest_tools_new.txt|A test file|" & vbLf,
+                         Sub()
+                             Using f As New Form13
+                                 Assert.True(f.CheckNow())
+                                 Assert.Equal("T357", f.Label1.Text)
+                                 Assert.Equal("T363 99.0.0.0", f.Label3.Text)
+                                 Assert.Equal("Faster" & vbNewLine & "Smaller", f.TextBox1.Text)
+                                 Assert.Equal("Data\JCTest_tools_new.txt|A test file", f.ListView1.Items(0).Text & "|" & f.ListView1.Items(0).SubItems(1).Text)
+                                 Try
+                                     Assert.True(f.DownloadChecked())
+                                     Assert.Equal("T383", f.Label1.Text)
+                                     Assert.Equal("new file", File.ReadAllText(sLocal))
+                                 Finally
+                                     File.Delete(sLocal)
+                                 End Try
+                             End Using
+                         End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub NoUpdateWhenVersionAndFilesMatch()
+        Dim sLocal = AppPath(False) & "Data\JCTest_tools_same.txt"
+        File.WriteAllText(sLocal, "same")
+        Try
+            WithUpdateSource("[Update]" & vbLf & "Version=" & Application.ProductVersion & vbLf & "[Files]" & vbLf & "0=Data\JCTest_tools_same.txt|Same|" & Update.GetMD5Checksum(sLocal) & vbLf,
+                             Sub()
+                                 Using f As New Form13
+                                     Assert.True(f.CheckNow())
+                                     Assert.Equal("T359", f.Label1.Text)
+                                     Assert.Equal(0, f.ListView1.Items.Count)
+                                     Assert.False(f.Button1.Enabled)
+                                 End Using
+                             End Sub)
+        Finally
+            File.Delete(sLocal)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub UnreachableUpdateSourceGivesTheCannotConnectText()
+        WithUpdateSource("", Sub()
+                                 Using f As New Form13
+                                     Assert.False(f.CheckNow())
+                                     Assert.Equal("T380", f.Label1.Text)
+                                 End Using
+                             End Sub, False)
+    End Sub
+
+    <Fact>
+    Public Sub WrongProductKeyIsRefusedAndNothingRegisters()
+        Dim Typed = BackupTyped
+        WithTexts(Sub()
+                      Using f As New Form10
+                          f.TextBox1.Text = "Test User"
+                          f.TextBox2.Text = "abcde-fghij-klmno-pqrst-uvwxy-zabcd-efghi"
+                          f.TextBox2.ForeColor = Color.Black
+                          GetType(Form10).GetMethod("Button41_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, {f.Button41, EventArgs.Empty})
+                          Assert.Equal("T251", f.Label4.Text)
+                          Assert.True(f.Button41.Enabled)
+                      End Using
+                  End Sub)
+        Assert.NotEqual("abcde-fghij-klmno-pqrst-uvwxy-zabcd-efghi", Iniwork.sGetINI(LPatch, "Data", "Product key", ""))
+        Assert.Equal(Typed, BackupTyped)
+    End Sub
+
+    <Fact>
+    Public Sub ActivationIsRefusedByTheService()
+        Dim sUrl = "http://localhost:" & FreePort() & "/activation/"
+        Dim Service As New ActivationService(sUrl)
+        Service.Start()
+        Iniwork.writeINI(AppPath(False) & ConfPatch, "Activation", "Server", sUrl, False)
+        Try
+            WithTexts(Sub()
+                          Using f As New Form17
+                              Assert.False(f.Activate())
+                              Assert.Equal("T432", f.Label2.Text)
+                          End Using
+                      End Sub)
+            Assert.Equal("", Iniwork.sGetINI(LPatch, "Data", "HardwareKey", ""))
+            Assert.NotNull(CheckHardware(Iniwork.sGetINI(LPatch, "Data", "HardwareKey", ""), "abcde"))
+            Assert.NotEqual("195", jb7(2))
+        Finally
+            Iniwork.writeINI(AppPath(False) & ConfPatch, "Activation", "Server", "", True)
+            Service.Stop()
+        End Try
+    End Sub
+
 End Class

@@ -1,0 +1,49 @@
+' Stand-in for the vendor's activation service, which can't be had here: a small HttpListener on
+' this machine that Form17 asks ([Activation] Server in Config.set). It always refuses: every
+' activation request gets "REFUSED" and the count of activations left is 0. Tests start it
+' in-process; by hand:
+'   csharp -r:WindowsApplication1.exe -e 'WindowsApplication1.ActivationService.Main(new string[]{"http://localhost:8766/activation/"})'
+Public Class ActivationService
+    Private Listener As New System.Net.HttpListener
+
+    Public Sub New(ByVal sPrefix As String)
+        Listener.Prefixes.Add(sPrefix)
+    End Sub
+
+    Public Sub Start()
+        Listener.Start()
+        Dim t As New System.Threading.Thread(AddressOf Serve)
+        t.IsBackground = True
+        t.Start()
+    End Sub
+
+    Public Sub [Stop]()
+        Listener.Close()
+    End Sub
+
+    Private Sub Serve()
+        Do
+            Dim c As System.Net.HttpListenerContext
+            Try
+                c = Listener.GetContext()
+            Catch
+                Exit Do
+            End Try
+            Try
+                Dim b() As Byte = System.Text.Encoding.UTF8.GetBytes(If(c.Request.QueryString("count") IsNot Nothing, "0", "REFUSED"))
+                c.Response.ContentLength64 = b.Length
+                c.Response.OutputStream.Write(b, 0, b.Length)
+                c.Response.Close()
+            Catch
+            End Try
+        Loop
+    End Sub
+
+    Public Shared Sub Main(ByVal args() As String)
+        Dim s As New ActivationService(args(0))
+        s.Start()
+        Console.WriteLine("Activation stand-in (always refuses) at " & args(0) & "; Enter stops it.")
+        Console.ReadLine()
+        s.Stop()
+    End Sub
+End Class
