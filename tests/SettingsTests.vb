@@ -42,4 +42,74 @@ Public Class SettingsTests
             UiThread.Run(Sub() WindowsApplication1.My.MyProject.Forms.Form1.GetSettings())
         End Try
     End Sub
+
+    ''' <summary>The general page: the backup box toggled and saved, then read back by GetSettings.</summary>
+    <Fact>
+    Public Sub ASettingSavedOnItsPageHoldsAfterGetSettings()
+        Dim sFile As String = TempConf()
+        Try
+            UiThread.Run(Sub()
+                             WindowsApplication1.My.MyProject.Forms.Form1.GetSettings()
+                             Using f As New Form14
+                                 f.GetSetting(0)
+                                 Assert.True(f.CheckBox13.Checked)
+                                 f.CheckBox13.Checked = False
+                             End Using
+                             SettingAPP(19) = "1"
+                             WindowsApplication1.My.MyProject.Forms.Form1.GetSettings()
+                         End Sub)
+            Assert.Equal("0", Iniwork.sGetINI(sFile, "Backup", "CreateBackup", ""))
+            Assert.Equal("0", SettingAPP(19))
+            Assert.Equal("0", SettingAPP(27))
+        Finally
+            Done(sFile)
+        End Try
+    End Sub
+
+    ''' <summary>A .lng file in the language folder is listed, chosen on the general page, relabels a label and is saved.</summary>
+    <Fact>
+    Public Sub ALanguageFileIsListedChosenAndRelabels()
+        Dim sFile As String = TempConf()
+        Dim sName As String = "JCTest_mod_" & Guid.NewGuid.ToString("N").Substring(0, 8)
+        Dim sLng As String = AppPath(False) & "Data\Language\" & sName & ".lng"
+        Directory.CreateDirectory(AppPath(False) & "Data\Language")
+        File.WriteAllText(sLng, "[Translate]" & vbCrLf & "441=Relabelled by the test" & vbCrLf)
+        Try
+            UiThread.Run(Sub()
+                             WindowsApplication1.My.MyProject.Forms.Form1.GetSettings()
+                             Using f As New Form14
+                                 f.GetSetting(0)
+                                 Assert.Equal("English [Default]", f.ComboBox6.Items(0))
+                                 Assert.Contains(sName, LanguageList)
+                                 AppLoadComplete = 7
+                                 f.ComboBox6.SelectedIndex = f.ComboBox6.Items.IndexOf(sName)
+                                 Assert.Equal(sName & ".lng", CurLang)
+                                 Assert.Equal("Relabelled by the test", f.LinkLabel5.Text)
+                             End Using
+                         End Sub)
+            Assert.Equal(sName, Iniwork.sGetINI(sFile, "Language", "Name", ""))
+        Finally
+            AppLoadComplete = 0
+            File.Delete(sLng)
+            Done(sFile)
+            UiThread.Run(Sub() WindowsApplication1.My.MyProject.Forms.Form1.GetSettings())
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub HslSettingsTintTheHeaderImage()
+        UiThread.Run(Sub()
+                         Dim f As Form1 = WindowsApplication1.My.MyProject.Forms.Form1
+                         If f.PictureBox1 Is Nothing Then f.PictureBox1 = New PictureBox
+                         Dim Plain As Bitmap = WindowsApplication1.My.Resources.Resources.MatteBlue
+                         SettingAPP(68) = "0" : SettingAPP(69) = "0" : SettingAPP(70) = "0"
+                         SetHeaderColor()
+                         Assert.Equal(Plain.GetPixel(20, 20), CType(f.PictureBox1.BackgroundImage, Bitmap).GetPixel(20, 20))
+                         SettingAPP(68) = "90" : SettingAPP(69) = "40" : SettingAPP(70) = "-20"
+                         SetHeaderColor()
+                         Assert.NotEqual(Plain.GetPixel(20, 20), CType(f.PictureBox1.BackgroundImage, Bitmap).GetPixel(20, 20))
+                         SettingAPP(68) = "0" : SettingAPP(69) = "0" : SettingAPP(70) = "0"
+                         SetHeaderColor()
+                     End Sub)
+    End Sub
 End Class
