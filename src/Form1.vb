@@ -11,10 +11,10 @@ Partial Public Class Form1
 #Region "---Global Final-"
 
     ''' <summary>
-    ''' Array fields stay Nothing until their first ReDim, so UBound or For Each on them before that
-    ''' throws. The same holds for every array field in this class.
+    ''' UMt has a slot per uninstall worker (TrN 0 to 9). Array fields declared without a size stay
+    ''' Nothing until their first ReDim, so UBound or For Each on them before that throws.
     ''' </summary>
-    Private UMt() As Integer
+    Private UMt(9) As Integer
     Private CountUM As Integer
 
     Private FstartS As Boolean                                                  '---Block restart programm 
@@ -82,7 +82,7 @@ Partial Public Class Form1
     Private stopwithoneclick1 As Boolean
     Private stopwithoneclick2 As Boolean
 
-    Private AllPaths() As String
+    Private AllPaths() As String = {Environment.GetFolderPath(Environment.SpecialFolder.Windows), Environment.SystemDirectory, Environment.GetFolderPath(Environment.SpecialFolder.ProgramFiles), Environment.GetFolderPath(Environment.SpecialFolder.ProgramFilesX86)}
 
     ''' <summary>
     ''' Public fields like this one can be read and written from outside the form, so renaming or
@@ -99,8 +99,8 @@ Partial Public Class Form1
     ''' </summary>
     Private scTD As Threading.SynchronizationContext
 
-    Private MulStr As String
-    Private ExpandStr As String
+    Private MulStr As String = "MultiString"
+    Private ExpandStr As String = "ExpandString"
 
     Private NowIsFindFile As Integer
     Private NowIsDelFile As Integer
@@ -182,7 +182,7 @@ Partial Public Class Form1
     ''' Adding a key that already exists throws ArgumentException. The field itself is Nothing until
     ''' a Collection is assigned.
     ''' </summary>
-    Public VirtualLVUninstallM As Collection
+    Public VirtualLVUninstallM As New Collection
     Private ScanSoftwareControl As Integer
     Private currentstatepanel As Integer
 
@@ -267,7 +267,7 @@ Partial Public Class Form1
     Private ListViewNameUM1 As ListView
     Private ElementsName As Object
 
-    Private iAm As Boolean
+    Private iAm As Boolean = New System.Security.Principal.WindowsPrincipal(System.Security.Principal.WindowsIdentity.GetCurrent()).IsInRole(System.Security.Principal.WindowsBuiltInRole.Administrator)
     Private sp As Integer
 
     '-----Частота обновления прогресс баров----
@@ -278,7 +278,7 @@ Partial Public Class Form1
 
 
     Private LV1NotChange As Boolean
-    Private TrI() As String
+    Private TrI(8) As String
     Private rsp As Boolean
 
     ''' <summary>
