@@ -227,6 +227,7 @@ Partial Public Class Form1
                 vBackUPpath = AppPath(False) & "Backup\StartUP Manager.Backup"
                 CreateBackupStartUP(0)
                 DeleteStartUPS(0)
+                If NeedRecreateJ = 1 Then ReCreateStartUpBackUp() : NeedRecreateJ = 0
                 ToolStripLabel5.Text = LanguageBD(164) & " " & ListView4.Items.Count
             Case 5
                 If CurentUninstallS = "" Then Exit Sub
