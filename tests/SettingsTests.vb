@@ -1,0 +1,115 @@
+''' <summary>GetSettings and Config.set, the settings pages, languages and the header tint.</summary>
+Public Class SettingsTests
+
+    ''' <summary>Points ConfPatch (taken relative to the exe folder) at a new file in the temp folder.</summary>
+    Private Function TempConf() As String
+        Dim sFile As String = Path.Combine(Path.GetTempPath, "JCTest_mod_" & Guid.NewGuid.ToString("N"), "Config.set")
+        ConfPatch = Uri.UnescapeDataString(New Uri(AppPath(False).Replace("\", "/")).MakeRelativeUri(New Uri(sFile)).ToString)
+        Return sFile
+    End Function
+
+    Private Sub Done(ByVal sFile As String)
+        ConfPatch = "Data\Config.set"
+        If Directory.Exists(Path.GetDirectoryName(sFile)) Then Directory.Delete(Path.GetDirectoryName(sFile), True)
+    End Sub
+
+    <Fact>
+    Public Sub GetSettingsReadsConfigSetAndDefaultsWithout()
+        Dim sFile As String = TempConf()
+        Try
+            UiThread.Run(Sub() WindowsApplication1.My.MyProject.Forms.Form1.GetSettings())
+            Assert.Equal("English [Default]", SettingAPP(0))
+            Assert.Equal("1", SettingAPP(15))
+            Assert.Equal("30", SettingAPP(33))
+            Assert.Equal(1, CountCore)
+            Assert.Equal("1", ScanHistoryCheck(3))
+            Assert.Equal("English [Default]", CurLang)
+            Iniwork.writeINI(sFile, "ScanRegSetting", "DeepScan", "0", False)
+            Iniwork.writeINI(sFile, "ScanRegSetting", "Thread", "2", False)
+            Iniwork.writeINI(sFile, "OneClick", "SecToADel", "45", False)
+            Iniwork.writeINI(sFile, "Schedule", "JDC", "0", False)
+            Iniwork.writeINI(sFile, "History", "3", "0", False)
+            Iniwork.writeINI(sFile, "UI", "HH", "12", False)
+            UiThread.Run(Sub() WindowsApplication1.My.MyProject.Forms.Form1.GetSettings())
+            Assert.Equal("0", SettingAPP(15))
+            Assert.Equal(3, CountCore)
+            Assert.Equal("45", SettingAPP(33))
+            Assert.Equal("0", SettingAPP(57))
+            Assert.Equal("0", ScanHistoryCheck(3))
+            Assert.Equal("12", SettingAPP(75))
+        Finally
+            Done(sFile)
+            UiThread.Run(Sub() WindowsApplication1.My.MyProject.Forms.Form1.GetSettings())
+        End Try
+    End Sub
+
+    ''' <summary>The general page: the backup box toggled and saved, then read back by GetSettings.</summary>
+    <Fact>
+    Public Sub ASettingSavedOnItsPageHoldsAfterGetSettings()
+        Dim sFile As String = TempConf()
+        Try
+            UiThread.Run(Sub()
+                             WindowsApplication1.My.MyProject.Forms.Form1.GetSettings()
+                             Using f As New Form14
+                                 f.GetSetting(0)
+                                 Assert.True(f.CheckBox13.Checked)
+                                 f.CheckBox13.Checked = False
+                             End Using
+                             SettingAPP(19) = "1"
+                             WindowsApplication1.My.MyProject.Forms.Form1.GetSettings()
+                         End Sub)
+            Assert.Equal("0", Iniwork.sGetINI(sFile, "Backup", "CreateBackup", ""))
+            Assert.Equal("0", SettingAPP(19))
+            Assert.Equal("0", SettingAPP(27))
+        Finally
+            Done(sFile)
+        End Try
+    End Sub
+
+    ''' <summary>A .lng file in the language folder is listed, chosen on the general page, relabels a label and is saved.</summary>
+    <Fact>
+    Public Sub ALanguageFileIsListedChosenAndRelabels()
+        Dim sFile As String = TempConf()
+        Dim sName As String = "JCTest_mod_" & Guid.NewGuid.ToString("N").Substring(0, 8)
+        Dim sLng As String = AppPath(False) & "Data\Language\" & sName & ".lng"
+        Directory.CreateDirectory(AppPath(False) & "Data\Language")
+        File.WriteAllText(sLng, "[Translate]" & vbCrLf & "441=Relabelled by the test" & vbCrLf)
+        Try
+            UiThread.Run(Sub()
+                             WindowsApplication1.My.MyProject.Forms.Form1.GetSettings()
+                             Using f As New Form14
+                                 f.GetSetting(0)
+                                 Assert.Equal("English [Default]", f.ComboBox6.Items(0))
+                                 Assert.Contains(sName, LanguageList)
+                                 AppLoadComplete = 7
+                                 f.ComboBox6.SelectedIndex = f.ComboBox6.Items.IndexOf(sName)
+                                 Assert.Equal(sName & ".lng", CurLang)
+                                 Assert.Equal("Relabelled by the test", f.LinkLabel5.Text)
+                             End Using
+                         End Sub)
+            Assert.Equal(sName, Iniwork.sGetINI(sFile, "Language", "Name", ""))
+        Finally
+            AppLoadComplete = 0
+            File.Delete(sLng)
+            Done(sFile)
+            UiThread.Run(Sub() WindowsApplication1.My.MyProject.Forms.Form1.GetSettings())
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub HslSettingsTintTheHeaderImage()
+        UiThread.Run(Sub()
+                         Dim f As Form1 = WindowsApplication1.My.MyProject.Forms.Form1
+                         If f.PictureBox1 Is Nothing Then f.PictureBox1 = New PictureBox
+                         Dim Plain As Bitmap = WindowsApplication1.My.Resources.Resources.MatteBlue
+                         SettingAPP(68) = "0" : SettingAPP(69) = "0" : SettingAPP(70) = "0"
+                         SetHeaderColor()
+                         Assert.Equal(Plain.GetPixel(20, 20), CType(f.PictureBox1.BackgroundImage, Bitmap).GetPixel(20, 20))
+                         SettingAPP(68) = "90" : SettingAPP(69) = "40" : SettingAPP(70) = "-20"
+                         SetHeaderColor()
+                         Assert.NotEqual(Plain.GetPixel(20, 20), CType(f.PictureBox1.BackgroundImage, Bitmap).GetPixel(20, 20))
+                         SettingAPP(68) = "0" : SettingAPP(69) = "0" : SettingAPP(70) = "0"
+                         SetHeaderColor()
+                     End Sub)
+    End Sub
+End Class
