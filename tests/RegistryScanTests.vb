@@ -1,0 +1,173 @@
+''' <summary>
+''' The registry scan of the first tab as the program runs it (Form1.StartRegScans over the categories
+''' SettingAPP(4..15) turns on), then backup and delete (CreateBackupAutomatic, DeleteErrors) and the
+''' ignore list. Faults are seeded where each category reads, every key or value named JCTest_reg6_...;
+''' under Mono HKCR is its own hive (no merge of HKCU\Software\Classes), so the class keys the checks
+''' read through HKCR are seeded there as well.
+''' </summary>
+Public Class RegistryScanTests
+    Const N As String = "JCTest_reg6_"
+    Const Missing As String = "C:\JCTest_reg6_gone\"
+    Const Cv As String = "Software\Microsoft\Windows\CurrentVersion\"
+
+    ' (hive, key, value name, data); value name Nothing = only the key.
+    Private Shared ReadOnly Seeds As Object()() = {
+        New Object() {Registry.CurrentUser, "Software\Classes\CLSID\{" & N & "com}", Nothing, Nothing},
+        New Object() {Registry.ClassesRoot, "CLSID\{" & N & "com}\InprocServer32", "", Missing & "gone.dll"},
+        New Object() {Registry.CurrentUser, "Software\Classes\" & N & "ftype", Nothing, Nothing},
+        New Object() {Registry.ClassesRoot, N & "ftype\DefaultIcon", "", Missing & "gone.ico"},
+        New Object() {Registry.CurrentUser, Cv & "App Paths\" & N & "app.exe", "", Missing & "app.exe"},
+        New Object() {Registry.CurrentUser, Cv & "Run", N & "run", Missing & "run.exe"},
+        New Object() {Registry.CurrentUser, Cv & "Uninstall\" & N & "unins", "UninstallString", Missing & "unins000.exe"},
+        New Object() {Registry.CurrentUser, Cv & "Explorer\MenuOrder\Start Menu2\Programs\" & N & "menu", Nothing, Nothing},
+        New Object() {Registry.CurrentUser, "Software\Microsoft\Windows NT\CurrentVersion\Fonts", N & "font", Missing & "font.ttf"},
+        New Object() {Registry.CurrentUser, "AppEvents\Schemes\Apps\" & N & "snd\" & N & "evt\.Current", "", Missing & "ding.wav"},
+        New Object() {Registry.CurrentUser, "Software\" & N & "deep", "Path", Missing & "deep.exe"}}
+
+    Private Shared Sub Seed()
+        For Each s As Object() In Seeds
+            Using k As RegistryKey = DirectCast(s(0), RegistryKey).CreateSubKey(CStr(s(1)))
+                If s(2) IsNot Nothing Then k.SetValue(CStr(s(2)), CStr(s(3)))
+            End Using
+        Next
+    End Sub
+
+    Private Shared Sub Unseed()
+        For Each s As Object() In Seeds
+            Dim sKey As String = CStr(s(1))
+            Try
+                If sKey.Contains(N) Then
+                    ' Delete from the first JCTest_reg6_ segment down.
+                    Dim p As Integer = sKey.IndexOf(N)
+                    Dim e As Integer = sKey.IndexOf("\", p)
+                    DirectCast(s(0), RegistryKey).DeleteSubKeyTree(If(e < 0, sKey, sKey.Substring(0, e)), False)
+                Else
+                    Using k As RegistryKey = DirectCast(s(0), RegistryKey).OpenSubKey(sKey, True)
+                        If k IsNot Nothing Then k.DeleteValue(CStr(s(2)), False)
+                    End Using
+                End If
+            Catch
+            End Try
+        Next
+    End Sub
+
+    ''' <summary>Scans with every category on, as Scan does once start-up is done.</summary>
+    Private Shared Function Scan() As Form1
+        Dim f As Form1 = WindowsApplication1.My.MyProject.Forms.Form1
+        For c As Integer = 4 To 15
+            SettingAPP(c) = "1"
+        Next
+        f.StartRegScans()
+        Return f
+    End Function
+
+    Private Shared Function Row(ByVal f As Form1, ByVal sPart As String) As ListViewItem
+        For Each it As ListViewItem In f.ListView1.Items
+            If it.SubItems(2).Text.Contains(sPart) OrElse it.Text.Contains(sPart) Then Return it
+        Next
+        Return Nothing
+    End Function
+
+    ''' <summary>Only the rows whose key names one of these parts stay checked (others' tests run too).</summary>
+    Private Shared Sub CheckOnly(ByVal f As Form1, ByVal ParamArray Parts() As String)
+        For i As Integer = 0 To f.ListView1.Items.Count - 1
+            Dim mine As Boolean = Parts.Any(Function(p) f.ListView1.Items(i).SubItems(2).Text.Contains(p) OrElse f.ListView1.Items(i).Text.Contains(p))
+            f.ListView1.Items(i).Checked = mine And f.ListView1.Items(i).Checked
+            f.AutoScanErrInitCheck.Items(i).Checked = f.ListView1.Items(i).Checked
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub ScanListsEachSeededFaultInItsCategory()
+        UiThread.Run(Sub()
+                         Seed()
+                         Try
+                             Dim f As Form1 = Scan()
+                             Dim Expect As New Dictionary(Of String, Integer) From {
+                                 {"{" & N & "com}", 10}, {N & "ftype", 11}, {N & "app.exe", 12}, {N & "run", 13},
+                                 {N & "unins", 15}, {N & "menu", 17}, {N & "font", 18}, {N & "evt", 20}, {N & "deep", 21}}
+                             Dim Lost As New List(Of String)
+                             For Each kv In Expect
+                                 Dim it As ListViewItem = Row(f, kv.Key)
+                                 If it Is Nothing OrElse CInt(it.Tag) <> kv.Value Then Lost.Add(kv.Key & "/" & kv.Value & If(it Is Nothing, "", "=" & CStr(it.Tag)))
+                             Next
+                             Assert.True(Lost.Count = 0, "not listed in its category: " & String.Join(", ", Lost))
+                             Assert.Equal(f.ListView1.Items.Count, f.AutoScanErrInitCheck.Items.Count)
+                             Assert.Contains(CStr(f.ListView1.Items.Count), f.ToolStripLabel1.Text)
+                         Finally
+                             Unseed()
+                         End Try
+                     End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub RepairWritesABackupNamingTheKeyAndDeletesIt()
+        UiThread.Run(Sub()
+                         Seed()
+                         Try
+                             Dim f As Form1 = Scan()
+                             Dim sKey As String = "HKEY_CURRENT_USER\" & Cv & "App Paths\" & N & "app.exe"
+                             Assert.True(Row(f, N & "app.exe").Checked)
+                             CheckOnly(f, N & "app.exe")
+                             vBackUPpath = AppPath(False) & "Backup\" & N & "repair.Backup"
+                             If File.Exists(vBackUPpath) Then File.Delete(vBackUPpath)
+                             f.CreateBackupAutomatic()
+                             f.DeleteErrors()
+                             Assert.Contains(sKey, File.ReadAllText(vBackUPpath))
+                             Assert.Null(Registry.CurrentUser.OpenSubKey(Cv & "App Paths\" & N & "app.exe"))
+                             Assert.Null(Row(f, N & "app.exe"))
+                             File.Delete(vBackUPpath)
+                         Finally
+                             Unseed()
+                         End Try
+                     End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub FileTypeFindingIsListedButNotDeletedWhileUnregistered()
+        UiThread.Run(Sub()
+                         Seed()
+                         Try
+                             Dim f As Form1 = Scan()
+                             Dim it As ListViewItem = Row(f, N & "ftype")
+                             Assert.NotNull(it)
+                             Assert.False(it.Checked)
+                             ' Even checked by hand, an unregistered copy leaves it in place.
+                             CheckOnly(f, N & "ftype")
+                             it.Checked = True
+                             f.AutoScanErrInitCheck.Items(it.Index).Checked = True
+                             vBackUPpath = AppPath(False) & "Backup\" & N & "ftype.Backup"
+                             f.CreateBackupAutomatic()
+                             f.DeleteErrors()
+                             Assert.NotNull(Registry.ClassesRoot.OpenSubKey(N & "ftype\DefaultIcon"))
+                             If File.Exists(vBackUPpath) Then File.Delete(vBackUPpath)
+                         Finally
+                             Unseed()
+                         End Try
+                     End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub KeyAddedToTheIgnoreListIsNotListedAgain()
+        UiThread.Run(Sub()
+                         Seed()
+                         Dim sFile As String = AppPath(False) & "Data\RegIgnore.jc"
+                         Dim Saved As String = If(File.Exists(sFile), File.ReadAllText(sFile), Nothing)
+                         Try
+                             Dim f As Form1 = Scan()
+                             Dim it As ListViewItem = Row(f, N & "unins")
+                             Assert.NotNull(it)
+                             ' The context menu's "ignore this key" on the selected row.
+                             f.ListView1.SelectedItems.Clear()
+                             it.Selected = True
+                             f.ToolStripMenuItem2.PerformClick()
+                             f = Scan()
+                             Assert.Null(Row(f, N & "unins"))
+                             Assert.NotNull(Row(f, N & "font"))
+                         Finally
+                             If Saved Is Nothing Then File.Delete(sFile) Else File.WriteAllText(sFile, Saved)
+                             Unseed()
+                         End Try
+                     End Sub)
+    End Sub
+End Class
