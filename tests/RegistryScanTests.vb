@@ -20,6 +20,7 @@ Public Class RegistryScanTests
         New Object() {Registry.CurrentUser, Cv & "Run", N & "run", Missing & "run.exe"},
         New Object() {Registry.CurrentUser, Cv & "Uninstall\" & N & "unins", "UninstallString", Missing & "unins000.exe"},
         New Object() {Registry.CurrentUser, Cv & "Explorer\MenuOrder\Start Menu2\Programs\" & N & "menu", Nothing, Nothing},
+        New Object() {Registry.CurrentUser, Cv & "Explorer\FileExts\." & N & "hist", Nothing, Nothing},
         New Object() {Registry.CurrentUser, "Software\Microsoft\Windows NT\CurrentVersion\Fonts", N & "font", Missing & "font.ttf"},
         New Object() {Registry.CurrentUser, "AppEvents\Schemes\Apps\" & N & "snd\" & N & "evt\.Current", "", Missing & "ding.wav"},
         New Object() {Registry.CurrentUser, "Software\" & N & "deep", "Path", Missing & "deep.exe"}}
@@ -63,15 +64,20 @@ Public Class RegistryScanTests
 
     Private Shared Function Row(ByVal f As Form1, ByVal sPart As String) As ListViewItem
         For Each it As ListViewItem In f.ListView1.Items
-            If it.SubItems(2).Text.Contains(sPart) OrElse it.Text.Contains(sPart) Then Return it
+            If Has(it, sPart) Then Return it
         Next
         Return Nothing
+    End Function
+
+    ''' <summary>Mono keeps key names in lower case, so rows are matched without case.</summary>
+    Private Shared Function Has(ByVal it As ListViewItem, ByVal sPart As String) As Boolean
+        Return it.SubItems(2).Text.IndexOf(sPart, StringComparison.OrdinalIgnoreCase) >= 0 OrElse it.Text.IndexOf(sPart, StringComparison.OrdinalIgnoreCase) >= 0
     End Function
 
     ''' <summary>Only the rows whose key names one of these parts stay checked (others' tests run too).</summary>
     Private Shared Sub CheckOnly(ByVal f As Form1, ByVal ParamArray Parts() As String)
         For i As Integer = 0 To f.ListView1.Items.Count - 1
-            Dim mine As Boolean = Parts.Any(Function(p) f.ListView1.Items(i).SubItems(2).Text.Contains(p) OrElse f.ListView1.Items(i).Text.Contains(p))
+            Dim mine As Boolean = Parts.Any(Function(p) Has(f.ListView1.Items(i), p))
             f.ListView1.Items(i).Checked = mine And f.ListView1.Items(i).Checked
             f.AutoScanErrInitCheck.Items(i).Checked = f.ListView1.Items(i).Checked
         Next
@@ -85,11 +91,11 @@ Public Class RegistryScanTests
                              Dim f As Form1 = Scan()
                              Dim Expect As New Dictionary(Of String, Integer) From {
                                  {"{" & N & "com}", 10}, {N & "ftype", 11}, {N & "app.exe", 12}, {N & "run", 13},
-                                 {N & "unins", 15}, {N & "menu", 17}, {N & "font", 18}, {N & "evt", 20}, {N & "deep", 21}}
+                                 {N & "unins", 15}, {N & "hist", 16}, {N & "menu", 17}, {N & "font", 18}, {N & "evt", 20}, {N & "deep", 21}}
                              Dim Lost As New List(Of String)
                              For Each kv In Expect
-                                 Dim it As ListViewItem = Row(f, kv.Key)
-                                 If it Is Nothing OrElse CInt(it.Tag) <> kv.Value Then Lost.Add(kv.Key & "/" & kv.Value & If(it Is Nothing, "", "=" & CStr(it.Tag)))
+                                 Dim k As String = kv.Key, t As Integer = kv.Value
+                                 If Not f.ListView1.Items.Cast(Of ListViewItem).Any(Function(it) Has(it, k) AndAlso CInt(it.Tag) = t) Then Lost.Add(k & "/" & t)
                              Next
                              Assert.True(Lost.Count = 0, "not listed in its category: " & String.Join(", ", Lost))
                              Assert.Equal(f.ListView1.Items.Count, f.AutoScanErrInitCheck.Items.Count)
@@ -113,7 +119,7 @@ Public Class RegistryScanTests
                              If File.Exists(vBackUPpath) Then File.Delete(vBackUPpath)
                              f.CreateBackupAutomatic()
                              f.DeleteErrors()
-                             Assert.Contains(sKey, File.ReadAllText(vBackUPpath))
+                             Assert.Contains(sKey.ToLower, File.ReadAllText(vBackUPpath).ToLower)
                              Assert.Null(Registry.CurrentUser.OpenSubKey(Cv & "App Paths\" & N & "app.exe"))
                              Assert.Null(Row(f, N & "app.exe"))
                              File.Delete(vBackUPpath)
