@@ -23,13 +23,21 @@ Public Class RegistryScanTests
         New Object() {Registry.CurrentUser, Cv & "Explorer\FileExts\." & N & "hist", Nothing, Nothing},
         New Object() {Registry.CurrentUser, "Software\Microsoft\Windows NT\CurrentVersion\Fonts", N & "font", Missing & "font.ttf"},
         New Object() {Registry.CurrentUser, "AppEvents\Schemes\Apps\" & N & "snd\" & N & "evt\.Current", "", Missing & "ding.wav"},
-        New Object() {Registry.CurrentUser, "Software\" & N & "deep", "Path", Missing & "deep.exe"}}
+        New Object() {Registry.CurrentUser, "Software\" & N & "deep", "Path", Missing & "deep.exe"},
+        New Object() {Registry.LocalMachine, Cv & "App Paths\" & N & "app.exe", "", Missing & "app.exe"},
+        New Object() {Registry.LocalMachine, "Software\Microsoft\Windows NT\CurrentVersion\Fonts", N & "font", Missing & "font.ttf"},
+        New Object() {Registry.LocalMachine, Cv & "SharedDLLs", Missing & N & "shared.dll", 1},
+        New Object() {Registry.LocalMachine, "Software\Microsoft\Windows\Help", N & "help.hlp", Missing}}
 
     Private Shared Sub Seed()
         For Each s As Object() In Seeds
-            Using k As RegistryKey = DirectCast(s(0), RegistryKey).CreateSubKey(CStr(s(1)))
-                If s(2) IsNot Nothing Then k.SetValue(CStr(s(2)), CStr(s(3)))
-            End Using
+            ' HKLM is written when the registry lets this user (root under Mono does).
+            Try
+                Using k As RegistryKey = DirectCast(s(0), RegistryKey).CreateSubKey(CStr(s(1)))
+                    If s(2) IsNot Nothing Then k.SetValue(CStr(s(2)), s(3))
+                End Using
+            Catch ex As Exception When s(0) Is Registry.LocalMachine
+            End Try
         Next
     End Sub
 
@@ -58,13 +66,14 @@ Public Class RegistryScanTests
         For c As Integer = 4 To 15
             SettingAPP(c) = "1"
         Next
+        saveBackUpinOneF = 0
         f.StartRegScans()
         Return f
     End Function
 
-    Private Shared Function Row(ByVal f As Form1, ByVal sPart As String) As ListViewItem
+    Private Shared Function Row(ByVal f As Form1, ByVal sPart As String, Optional ByVal iTag As Integer = 0) As ListViewItem
         For Each it As ListViewItem In f.ListView1.Items
-            If Has(it, sPart) Then Return it
+            If Has(it, sPart) AndAlso (iTag = 0 OrElse CInt(it.Tag) = iTag) Then Return it
         Next
         Return Nothing
     End Function
@@ -92,12 +101,18 @@ Public Class RegistryScanTests
                              Dim Expect As New Dictionary(Of String, Integer) From {
                                  {"{" & N & "com}", 10}, {N & "ftype", 11}, {N & "app.exe", 12}, {N & "run", 13},
                                  {N & "unins", 15}, {N & "hist", 16}, {N & "menu", 17}, {N & "font", 18}, {N & "evt", 20}, {N & "deep", 21}}
+                             ' Shared DLLs and help files are read in HKLM only, by an administrator
+                             ' (iAm; root under Mono).
+                             If CBool(GetType(Form1).GetField("iAm", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)) Then
+                                 Expect.Add(N & "shared.dll", 14)
+                                 Expect.Add(N & "help.hlp", 19)
+                             End If
                              Dim Lost As New List(Of String)
                              For Each kv In Expect
                                  Dim k As String = kv.Key, t As Integer = kv.Value
                                  If Not f.ListView1.Items.Cast(Of ListViewItem).Any(Function(it) Has(it, k) AndAlso CInt(it.Tag) = t) Then Lost.Add(k & "/" & t)
                              Next
-                             Assert.True(Lost.Count = 0, "not listed in its category: " & String.Join(", ", Lost))
+                             Assert.True(Lost.Count = 0, "not listed in its category: " & String.Join(", ", Lost) & " rows: " & String.Join(" | ", f.ListView1.Items.Cast(Of ListViewItem).Where(Function(it) Has(it, N)).Select(Function(it) it.Text & ";" & it.SubItems(1).Text & ";" & it.SubItems(2).Text & ";" & CStr(it.Tag))))
                              Assert.Equal(f.ListView1.Items.Count, f.AutoScanErrInitCheck.Items.Count)
                              Assert.Contains(CStr(f.ListView1.Items.Count), f.ToolStripLabel1.Text)
                          Finally
@@ -112,16 +127,15 @@ Public Class RegistryScanTests
                          Seed()
                          Try
                              Dim f As Form1 = Scan()
-                             Dim sKey As String = "HKEY_CURRENT_USER\" & Cv & "App Paths\" & N & "app.exe"
-                             Assert.True(Row(f, N & "app.exe").Checked)
-                             CheckOnly(f, N & "app.exe")
-                             vBackUPpath = AppPath(False) & "Backup\" & N & "repair.Backup"
-                             If File.Exists(vBackUPpath) Then File.Delete(vBackUPpath)
-                             f.CreateBackupAutomatic()
-                             f.DeleteErrors()
+                             Dim sKey As String = "HKEY_CURRENT_USER\" & Cv & "Uninstall\" & N & "unins"
+                             Assert.True(Row(f, N & "unins", 15).Checked)
+                             CheckOnly(f, N & "unins")
+                             ' The delete button of the first tab: backup, then delete.
+                             f.TabControl1.SelectedIndex = 0
+                             f.ToolStripButton1.PerformClick()
                              Assert.Contains(sKey.ToLower, File.ReadAllText(vBackUPpath).ToLower)
-                             Assert.Null(Registry.CurrentUser.OpenSubKey(Cv & "App Paths\" & N & "app.exe"))
-                             Assert.Null(Row(f, N & "app.exe"))
+                             Assert.Null(Registry.CurrentUser.OpenSubKey(Cv & "Uninstall\" & N & "unins"))
+                             Assert.Null(Row(f, N & "unins", 15))
                              File.Delete(vBackUPpath)
                          Finally
                              Unseed()
@@ -135,16 +149,15 @@ Public Class RegistryScanTests
                          Seed()
                          Try
                              Dim f As Form1 = Scan()
-                             Dim it As ListViewItem = Row(f, N & "ftype")
+                             Dim it As ListViewItem = Row(f, N & "ftype", 11)
                              Assert.NotNull(it)
                              Assert.False(it.Checked)
                              ' Even checked by hand, an unregistered copy leaves it in place.
                              CheckOnly(f, N & "ftype")
                              it.Checked = True
                              f.AutoScanErrInitCheck.Items(it.Index).Checked = True
-                             vBackUPpath = AppPath(False) & "Backup\" & N & "ftype.Backup"
-                             f.CreateBackupAutomatic()
-                             f.DeleteErrors()
+                             f.TabControl1.SelectedIndex = 0
+                             f.ToolStripButton1.PerformClick()
                              Assert.NotNull(Registry.ClassesRoot.OpenSubKey(N & "ftype\DefaultIcon"))
                              If File.Exists(vBackUPpath) Then File.Delete(vBackUPpath)
                          Finally
@@ -161,15 +174,18 @@ Public Class RegistryScanTests
                          Dim Saved As String = If(File.Exists(sFile), File.ReadAllText(sFile), Nothing)
                          Try
                              Dim f As Form1 = Scan()
-                             Dim it As ListViewItem = Row(f, N & "unins")
+                             Dim it As ListViewItem = Row(f, N & "menu", 17)
                              Assert.NotNull(it)
                              ' The context menu's "ignore this key" on the selected row.
+                             ' Selection needs the list's window, as on screen.
+                             Dim h As IntPtr = f.ListView1.Handle
                              f.ListView1.SelectedItems.Clear()
                              it.Selected = True
                              f.ToolStripMenuItem2.PerformClick()
+                             Assert.Contains(N & "menu", File.ReadAllText(sFile), StringComparison.OrdinalIgnoreCase)
                              f = Scan()
-                             Assert.Null(Row(f, N & "unins"))
-                             Assert.NotNull(Row(f, N & "font"))
+                             Assert.Null(Row(f, N & "menu", 17))
+                             Assert.NotNull(Row(f, N & "run", 13))
                          Finally
                              If Saved Is Nothing Then File.Delete(sFile) Else File.WriteAllText(sFile, Saved)
                              Unseed()
