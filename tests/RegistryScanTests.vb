@@ -42,6 +42,8 @@ Public Class RegistryScanTests
     End Sub
 
     Private Shared Sub Unseed()
+        ' The scanned window goes too, so the next test (any class) starts a fresh Form1.
+        WindowsApplication1.My.MyProject.Forms.Form1.Dispose()
         For Each s As Object() In Seeds
             Dim sKey As String = CStr(s(1))
             Try
