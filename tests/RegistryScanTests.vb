@@ -194,4 +194,48 @@ Public Class RegistryScanTests
                          End Try
                      End Sub)
     End Sub
+
+    ''' <summary>
+    ''' Form7's buttons end by restyling the list through uxtheme (Windows only); under Mono that
+    ''' call fails after the list and file are done, and the handler has no error handling.
+    ''' </summary>
+    Private Shared Sub Click(ByVal b As ToolStripItem)
+        Try
+            b.PerformClick()
+        Catch ex As DllNotFoundException
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub IgnoreListWindowAddsListsAndDeletesPaths()
+        UiThread.Run(Sub()
+                         Dim sFile As String = AppPath(False) & "Data\FSIgnore.jc"
+                         Dim Saved As String = If(File.Exists(sFile), File.ReadAllText(sFile), Nothing)
+                         If Saved IsNot Nothing Then File.Delete(sFile)
+                         Dim sPath As String = "C:\" & N & "keep\file.tmp"
+                         Dim F7 As Form7 = Nothing
+                         Try
+                             ' Form14's files-and-folders button: type 1, then the window.
+                             CurentIgnoreType = 1
+                             F7 = WindowsApplication1.My.MyProject.Forms.Form7
+                             F7.Show()
+                             F7.TextBox1.Text = sPath
+                             Click(F7.ToolStripButton4)
+                             Assert.Equal(sPath, F7.ListView1.Items(0).Text)
+                             F7.Dispose()
+                             ' Opened again, the list comes from the file.
+                             F7 = WindowsApplication1.My.MyProject.Forms.Form7
+                             F7.Show()
+                             Assert.Equal(1, F7.ListView1.Items.Count)
+                             Assert.Equal(sPath, F7.ListView1.Items(0).Text)
+                             F7.ListView1.Items(0).Checked = True
+                             Click(F7.ToolStripButton1)
+                             Assert.Equal(0, F7.ListView1.Items.Count)
+                             Assert.False(File.Exists(sFile))
+                         Finally
+                             If F7 IsNot Nothing Then F7.Dispose()
+                             If Saved IsNot Nothing Then File.WriteAllText(sFile, Saved)
+                         End Try
+                     End Sub)
+    End Sub
 End Class
