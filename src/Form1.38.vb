@@ -127,13 +127,14 @@ Partial Public Class Form1
     End Sub
 
     ''' <summary>
-    ''' The deferred part of the start-up, run once after Form1_Load: the scan button look and the
-    ''' image lists. From here on FstartS lets the Scan buttons (through Timer1) start.
+    ''' The deferred part of the start-up, run once after Form1_Load: the scan button look (sized
+    ''' again now they carry their icon) and the image lists. From here on FstartS lets the Scan buttons (through Timer1) start.
     ''' </summary>
     Private Sub Timer4_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer4.Tick
         On Error Resume Next
         Timer4.Enabled = False
         SetButtons()
+        AdaptControls(True)
         SetIcons(1)
         FstartS = True
     End Sub

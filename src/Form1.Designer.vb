@@ -285,36 +285,42 @@ Partial Class Form1
         Me.Button6.FlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.Button6.FlatAppearance.BorderSize = 0
         Me.Button6.BackColor = System.Drawing.Color.Transparent
+        Me.Button6.Font = New System.Drawing.Font("Microsoft Sans Serif", 14.0!, System.Drawing.FontStyle.Bold)
+        Me.Button6.ForeColor = System.Drawing.Color.White
         Me.Button6.UseVisualStyleBackColor = False
         Me.Button6.Location = New System.Drawing.Point(946, 4)
         Me.Button6.Name = "Button6"
         Me.Button6.Size = New System.Drawing.Size(34, 32)
         Me.Button6.Tag = ""
-        Me.Button6.Text = ""
+        Me.Button6.Text = "⚙"
         '
         'Button7
         '
         Me.Button7.FlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.Button7.FlatAppearance.BorderSize = 0
         Me.Button7.BackColor = System.Drawing.Color.Transparent
+        Me.Button7.Font = New System.Drawing.Font("Microsoft Sans Serif", 14.0!, System.Drawing.FontStyle.Bold)
+        Me.Button7.ForeColor = System.Drawing.Color.White
         Me.Button7.UseVisualStyleBackColor = False
         Me.Button7.Location = New System.Drawing.Point(903, 4)
         Me.Button7.Name = "Button7"
         Me.Button7.Size = New System.Drawing.Size(34, 32)
         Me.Button7.Tag = ""
-        Me.Button7.Text = ""
+        Me.Button7.Text = "↺"
         '
         'Button8
         '
         Me.Button8.FlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.Button8.FlatAppearance.BorderSize = 0
         Me.Button8.BackColor = System.Drawing.Color.Transparent
+        Me.Button8.Font = New System.Drawing.Font("Microsoft Sans Serif", 14.0!, System.Drawing.FontStyle.Bold)
+        Me.Button8.ForeColor = System.Drawing.Color.White
         Me.Button8.UseVisualStyleBackColor = False
         Me.Button8.Location = New System.Drawing.Point(860, 4)
         Me.Button8.Name = "Button8"
         Me.Button8.Size = New System.Drawing.Size(34, 32)
         Me.Button8.Tag = ""
-        Me.Button8.Text = ""
+        Me.Button8.Text = "1"
         '
         'LinkLabel1
         '
