@@ -96,6 +96,7 @@ Partial Public Class Form1
         ProgressBar6.Style = ProgressBarStyle.Blocks
         ProgressBar6.Minimum = 0
         ProgressBar6.Value = 0
+        ProgressBar6.Step = 1
         ProgressBar6.Maximum = Apps.Count + Drives.Count + 1
         ProgressBar6.Visible = True
         If Form6.Visible Then
