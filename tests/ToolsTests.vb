@@ -64,7 +64,7 @@ Public Class ToolsTests
         End Try
     End Sub
 
-    <Fact(Skip:="waits for Module1's backup helpers")>
+    <Fact>
     Public Sub DeletingACheckedHitLeavesABackup()
         Dim k = MakeKey("S3")
         k.SetValue("qzdel5", "gone soon")
@@ -93,6 +93,54 @@ Public Class ToolsTests
         Finally
             DropKey("S3")
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub RegBackupRestoreBringsADeletedValueBack()
+        Dim k = MakeKey("B1")
+        k.SetValue("name", "text ""quoted"" \ here")
+        k.SetValue("num", -2, RegistryValueKind.DWord)
+        k.SetValue("multi", New String() {"a", "b"})
+        k.Close()
+        Try
+            UiThread.Run(Sub()
+                             Using f As New Form12
+                                 f.RadioButton2.Checked = True
+                                 f.RadioButton4.Checked = True
+                                 f.TextBox1.Text = "HKEY_CURRENT_USER\" & TestKey & "\B1"
+                                 Dim sDir = f.CreateBackup()
+                                 Try
+                                     Assert.Contains("""num""=dword:fffffffe", File.ReadAllText(sDir & "\Backup.reg"))
+                                     Registry.CurrentUser.DeleteSubKeyTree(TestKey & "\B1")
+                                     f.PrepareRestore(sDir)
+                                     Module1.RBcopleate = 1
+                                     f.ShowResult()
+                                     Assert.Equal("", Iniwork.sGetINI(AppPath(False) & ConfPatch, "RegBackup", "Restore", ""))
+                                 Finally
+                                     Module1.RBcopleate = 0
+                                     Directory.Delete(sDir, True)
+                                 End Try
+                             End Using
+                         End Sub)
+            Using k2 = Registry.CurrentUser.OpenSubKey(TestKey & "\B1")
+                Assert.Equal("text ""quoted"" \ here", k2.GetValue("name"))
+                Assert.Equal(-2, k2.GetValue("num"))
+                Assert.Equal({"a", "b"}, k2.GetValue("multi"))
+            End Using
+        Finally
+            DropKey("B1")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub OptimizerAnalysisReportsTheFailingWindowsCall()
+        UiThread.Run(Sub()
+                         Using f As New Form11
+                             Assert.False(f.Analyse())
+                             Assert.False(f.Button2.Enabled)
+                             Assert.Contains("kernel32", f.Label3.Text)
+                         End Using
+                     End Sub)
     End Sub
 
 End Class
