@@ -37,6 +37,7 @@ Public Class DiskCleanerTests
                          End Sub)
         Finally
             GlobalVar.ScanDiskList = OldList
+            UiThread.Run(Sub() WindowsApplication1.My.MyProject.Forms.Form1 = Nothing)
             GlobalVar.ScanFileTypeCheck = OldChecks
             If OldIgn Is Nothing Then File.Delete(IgnFile) Else File.WriteAllText(IgnFile, OldIgn)
             Directory.Delete(T, True)
@@ -73,6 +74,7 @@ Public Class DiskCleanerTests
             Assert.True(File.Exists(U & "/u.tmp"))
         Finally
             GlobalVar.ScanDiskList = OldList
+            UiThread.Run(Sub() WindowsApplication1.My.MyProject.Forms.Form1 = Nothing)
             Directory.Delete(T, True)
             Directory.Delete(U, True)
         End Try
