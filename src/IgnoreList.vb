@@ -37,9 +37,6 @@ Module IgnoreList
     ''' Form1's context menu) also shows it in Form7's list when that form is open.
     ''' </summary>
     Public Sub AddInIgnore(ByVal sFile As String, ByVal sText As String, ByVal sCode As String, ByVal bNewFile As Boolean, ByVal bUserAdd As Boolean, ByVal iType As Integer)
-        If Trim(sText) = "" Then Exit Sub
-        Dim sDir As String = System.IO.Path.GetDirectoryName(sFile)
-        If sDir <> "" AndAlso Not System.IO.Directory.Exists(sDir) Then System.IO.Directory.CreateDirectory(sDir)
         Dim sLine As String = sText & "‡¦‡" & sCode & vbCrLf
         If bNewFile Then
             System.IO.File.WriteAllText(sFile, sLine, System.Text.Encoding.UTF8)
