@@ -73,8 +73,10 @@ Public Class BackupManagerTests
             writeINI(sReg, "Data", "Errors", "3", False)
             writeINI(sHist, "Data", "Count", "2", False)
             UiThread.Run(Sub()
+                             If LanguageBD(183) = "" Then WindowsApplication1.My.MyProject.Forms.Form1.SetLanguage()
                              Using f As New Form16
                                  f.Show()
+                                 Assert.Equal("History Cleaning", f.ComboBox1.Items(2))
                                  Assert.Contains(sReg, Rows(f))
                                  Assert.Contains(sHist, Rows(f))
                                  f.ComboBox1.SelectedIndex = 2
