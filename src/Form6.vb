@@ -188,7 +188,10 @@ Public Class Form6
             ' unseen, then shows Form1 again afterwards.
             If SettingAPP(64) = "1" Then
                 HideForm6()
-                Form1.Visible = False
+                ' Form1 is already minimised and transparent. Hiding it here, inside its own
+                ' Load (this runs from Form1_Load's switches), leaves every later show of Form1
+                ' waiting forever under Mono, so it stays as it is.
+                'Form1.Visible = False
             Else
                 Me.Update()
                 ShowForm6()

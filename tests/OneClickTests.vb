@@ -99,7 +99,7 @@ Public Class OneClickTests
     End Sub
 
     <Fact>
-    Public Sub CommandLineRegscanAutodelClearsTheRegistryOnly()
+    Public Sub CommandLineRegscanAutodelShowOnlyResultClearsTheRegistryOnly()
         Dim sConf As String = TempConf()
         Dim T As String = Path.GetDirectoryName(sConf)
         Dim OldList() As String = ScanDiskList
@@ -108,7 +108,7 @@ Public Class OneClickTests
             File.WriteAllBytes(T & "/junk.tmp", New Byte(99) {})
             ScanDiskList = New String() {"soft|0|Applications", "hdrive|1|Hard drives", T & "|1|" & T}
             vBackUPpath = ""
-            JAppCMD = New String() {"-regscan", "-autodel=0"}
+            JAppCMD = New String() {"-regscan", "-autodel=0", "-showonlyresult"}
             UiThread.Run(Sub()
                              WindowsApplication1.My.MyProject.Forms.Form1 = Nothing
                              Dim f As Form1 = WindowsApplication1.My.MyProject.Forms.Form1
@@ -117,6 +117,7 @@ Public Class OneClickTests
                          End Sub)
             Assert.Equal("1", SettingAPP(28))
             Assert.Equal("0", SettingAPP(29))
+            Assert.Equal("1", SettingAPP(64))
             Assert.True(ScheduleMode And UserCMDMode)
             Assert.Null(RunValue())
             Assert.True(File.Exists(T & "/junk.tmp"))
