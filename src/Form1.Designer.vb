@@ -1464,7 +1464,6 @@ Partial Class Form1
         'Label1
         '
         Me.Label1.AutoSize = False
-        Me.Label1.MinimumSize = New System.Drawing.Size(300, 16)
         Me.Label1.Location = New System.Drawing.Point(0, 0)
         Me.Label1.Name = "Label1"
         Me.Label1.Size = New System.Drawing.Size(300, 16)
