@@ -137,6 +137,7 @@ Partial Public Class Form1
         AdaptControls(True)
         SetIcons(1)
         FstartS = True
+        If Not GlobalVar.ScheduleMode Then Global.WindowsApplication1.Update.CheckUpdateAtStartUp()
     End Sub
 
     ''' <summary>Dots after the disk cleaner's status text (templbl3) while it works.</summary>
