@@ -3,9 +3,10 @@ Imports Microsoft.Win32
 ''' <summary>
 ''' Searches the registry below RootKey\SubKey for key names, value names and value data, as
 ''' SearchFlags says, and raises SearchFound for each hit. The work of one search is split among
-''' SearchThreadCount workers (at most eight, numbered from 1 in TrN); the workers only read the
-''' registry, and every SearchFound is raised on the thread that called DoSearch, so a handler may
-''' touch the form and start searches on other VReg objects.
+''' SearchThreadCount workers (at most eight, numbered from 1 in TrN). Mono's registry is not safe
+''' to read from several threads at once, so the workers take their turns on the thread that called
+''' DoSearch, where every SearchFound is raised: a handler may touch the form and start searches on
+''' other VReg objects.
 ''' </summary>
 Public Class VReg
 
@@ -53,17 +54,8 @@ Public Class VReg
     Public QwordS As Boolean
     Public BinaryS As Boolean
 
-    Private Class Hit
-        Public Key As String
-        Public ValueName As String
-        Public Value As Object
-        Public Found As FOUND_WHERE
-        Public ValueType As String
-        Public TrN As Integer
-    End Class
-
     Private StopNow As Boolean
-    Private Hits As New System.Collections.Concurrent.ConcurrentQueue(Of Hit)
+    Private sRootName As String
 
     Public Sub StopSearch()
         StopNow = True
@@ -72,68 +64,39 @@ Public Class VReg
     ''' <summary>Runs the search and returns when every hit has been raised.</summary>
     Public Sub DoSearch()
         StopNow = False
-        Hits = New System.Collections.Concurrent.ConcurrentQueue(Of Hit)
-        Dim sRoot As String = CType(RootKey, RegistryHive).ToString
-        sRoot = "HKEY_" & Choose(Array.IndexOf(New String() {"ClassesRoot", "CurrentUser", "LocalMachine", "Users", "CurrentConfig"}, sRoot) + 1, "CLASSES_ROOT", "CURRENT_USER", "LOCAL_MACHINE", "USERS", "CURRENT_CONFIG")
+        Dim iRoot As Integer = Array.IndexOf(New RegistryHive() {RegistryHive.ClassesRoot, RegistryHive.CurrentUser, RegistryHive.LocalMachine, RegistryHive.Users, RegistryHive.CurrentConfig}, CType(RootKey, RegistryHive))
+        sRootName = New String() {"HKEY_CLASSES_ROOT", "HKEY_CURRENT_USER", "HKEY_LOCAL_MACHINE", "HKEY_USERS", "HKEY_CURRENT_CONFIG"}(iRoot)
         Dim sBase As String = If(SubKey, "").Trim("\"c)
-        Dim Names() As String
-        Try
-            Using k As RegistryKey = RegistryKey.OpenBaseKey(CType(RootKey, RegistryHive), RegistryView.Default).OpenSubKey(sBase)
-                If k Is Nothing Then Exit Sub
-                Names = k.GetSubKeyNames()
-                ' The values of the start key itself are searched too.
-                CheckValues(k, sBase, 1)
-            End Using
-        Catch
-            Exit Sub
-        End Try
-
-        Dim iWorkers As Integer = Math.Max(1, Math.Min(Math.Min(SearchThreadCount, 8), Names.Length))
-        Dim Workers As New List(Of Threading.Thread)
-        For w As Integer = 1 To iWorkers
-            Dim iWorker As Integer = w
-            Dim Part As New List(Of String)
-            For i As Integer = w - 1 To Names.Length - 1 Step iWorkers
-                Part.Add(Names(i))
-            Next
-            Dim t As New Threading.Thread(Sub() SearchKeys(sBase, Part, iWorker))
-            t.IsBackground = True
-            Workers.Add(t)
-            t.Start()
-        Next
-
-        Dim Alive As Boolean = True
-        Do
-            Alive = Workers.Exists(Function(t) t.IsAlive)
-            Dim h As Hit = Nothing
-            Do While Hits.TryDequeue(h)
-                If StopNow Then Exit Do
-                RaiseEvent SearchFound(sRoot, h.Key, h.ValueName, h.Value, h.Found, h.ValueType, h.TrN)
-            Loop
-            If StopNow Then Exit Do
-            If Alive Then Threading.Thread.Sleep(1)
-        Loop While Alive
-        For Each t As Threading.Thread In Workers
-            t.Join()
-        Next
-    End Sub
-
-    Private Sub SearchKeys(ByVal sParent As String, ByVal Names As List(Of String), ByVal TrN As Integer)
         Try
             Using Root As RegistryKey = RegistryKey.OpenBaseKey(CType(RootKey, RegistryHive), RegistryView.Default)
-                For Each sName As String In Names
-                    If StopNow Then Exit Sub
-                    SearchKey(Root, If(sParent = "", sName, sParent & "\" & sName), sName, TrN)
+                Dim Names() As String
+                Using k As RegistryKey = Root.OpenSubKey(sBase)
+                    If k Is Nothing Then Exit Sub
+                    Names = k.GetSubKeyNames()
+                    ' The values of the start key itself are searched too.
+                    CheckValues(k, sBase, 1)
+                End Using
+                ' Worker w takes the names w, w + count, w + 2 * count, ...
+                Dim iWorkers As Integer = Math.Max(1, Math.Min(Math.Min(SearchThreadCount, 8), Names.Length))
+                For w As Integer = 1 To iWorkers
+                    For i As Integer = w - 1 To Names.Length - 1 Step iWorkers
+                        If StopNow Then Exit Sub
+                        SearchKey(Root, If(sBase = "", Names(i), sBase & "\" & Names(i)), Names(i), w)
+                    Next
                 Next
             End Using
         Catch
         End Try
     End Sub
 
+    Private Sub Found(ByVal sKey As String, ByVal sValueName As String, ByVal sValue As Object, ByVal lFound As FOUND_WHERE, ByVal vType As String, ByVal TrN As Integer)
+        If Not StopNow Then RaiseEvent SearchFound(sRootName, sKey, sValueName, sValue, lFound, vType, TrN)
+    End Sub
+
     Private Sub SearchKey(ByVal Root As RegistryKey, ByVal sPath As String, ByVal sName As String, ByVal TrN As Integer)
         If StopNow Then Exit Sub
         If (SearchFlags And SEARCH_FLAGS.KEY_NAME) <> 0 And Not SearchWithoutKeys Then
-            If Matches(sName) Then Hits.Enqueue(New Hit With {.Key = sPath, .ValueName = "", .Value = "", .Found = FOUND_WHERE.FOUND_IN_KEY_NAME, .ValueType = "", .TrN = TrN})
+            If Matches(sName) Then Found(sPath, "", "", FOUND_WHERE.FOUND_IN_KEY_NAME, "", TrN)
         End If
         Dim Children() As String = New String() {}
         Try
@@ -149,7 +112,7 @@ Public Class VReg
         Next
     End Sub
 
-    ''' <summary>Queues one hit for each value of the key whose name or data matches.</summary>
+    ''' <summary>Raises one hit for each value of the key whose name or data matches.</summary>
     Private Sub CheckValues(ByVal k As RegistryKey, ByVal sPath As String, ByVal TrN As Integer)
         If SearchWithoutValue Then Exit Sub
         If (SearchFlags And (SEARCH_FLAGS.VALUE_NAME Or SEARCH_FLAGS.VALUE_VALUE)) = 0 Then Exit Sub
@@ -166,13 +129,13 @@ Public Class VReg
             Else
                 sData = CStr(Data)
             End If
-            Dim Found As FOUND_WHERE = 0
+            Dim Where As FOUND_WHERE = 0
             If (SearchFlags And SEARCH_FLAGS.VALUE_NAME) <> 0 AndAlso Matches(sValueName) Then
-                Found = FOUND_WHERE.FOUND_IN_VALUE_NAME
+                Where = FOUND_WHERE.FOUND_IN_VALUE_NAME
             ElseIf (SearchFlags And SEARCH_FLAGS.VALUE_VALUE) <> 0 AndAlso Matches(sData) Then
-                Found = FOUND_WHERE.FOUND_IN_VALUE_VALUE
+                Where = FOUND_WHERE.FOUND_IN_VALUE_VALUE
             End If
-            If Found <> 0 Then Hits.Enqueue(New Hit With {.Key = sPath, .ValueName = sValueName, .Value = sData, .Found = Found, .ValueType = Kind.ToString, .TrN = TrN})
+            If Where <> 0 Then Found(sPath, sValueName, sData, Where, Kind.ToString, TrN)
         Next
     End Sub
 
