@@ -1,5 +1,3 @@
-Imports System.Drawing.Imaging
-
 ''' <summary>
 ''' A list column that remembers its sort direction and the kind of data it holds, for
 ''' Sorters.LVSorts. The TypeItms codes are the ones SortComparer reads: 1 text, 2 size, 3 date.

@@ -1,5 +1,3 @@
-Imports Microsoft.Win32
-
 ''' <summary>
 ''' Paths, registry access and the string helpers that the scans, backups and deletes share.
 ''' </summary>

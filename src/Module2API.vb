@@ -1,5 +1,3 @@
-Imports System.Runtime.InteropServices
-
 ''' <summary>Windows calls: messages to controls, shell folders, file properties, the recycle bin.</summary>
 Module Module2API
     Public Enum Folder

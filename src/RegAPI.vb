@@ -1,5 +1,3 @@
-Imports System.Runtime.InteropServices
-
 ''' <summary>Registry facts Microsoft.Win32.Registry does not give directly.</summary>
 Module RegAPI
     Private Const KEY_QUERY_VALUE As Integer = &H1

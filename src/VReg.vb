@@ -1,5 +1,3 @@
-Imports Microsoft.Win32
-
 ''' <summary>
 ''' Searches the registry below RootKey\SubKey for key names, value names and value data, as
 ''' SearchFlags says, and raises SearchFound for each hit. The work of one search is split among
