@@ -66,7 +66,7 @@ Module Module1
     End Sub
 
     ''' <summary>The registry root a hive stands for.</summary>
-    Private Function HiveKey(ByVal Hive As RegistryHive) As RegistryKey
+    Public Function HiveKey(ByVal Hive As RegistryHive) As RegistryKey
         Select Case Hive
             Case RegistryHive.ClassesRoot : Return Registry.ClassesRoot
             Case RegistryHive.CurrentUser : Return Registry.CurrentUser
@@ -214,7 +214,7 @@ Module Module1
     End Function
 
     ''' <summary>The hive a root name stands for (long or short form); False for an unknown root.</summary>
-    Private Function RootHive(ByVal sRoot As String, ByRef Hive As RegistryHive) As Boolean
+    Public Function RootHive(ByVal sRoot As String, ByRef Hive As RegistryHive) As Boolean
         Select Case UCase(sRoot)
             Case "HKEY_CLASSES_ROOT", "HKCR" : Hive = RegistryHive.ClassesRoot
             Case "HKEY_CURRENT_USER", "HKCU" : Hive = RegistryHive.CurrentUser
@@ -227,7 +227,7 @@ Module Module1
     End Function
 
     ''' <summary>Splits a full path; a path without a known root is taken as under HKEY_CLASSES_ROOT (as the COM rows give it).</summary>
-    Private Function SplitFull(ByVal sFullKey As String, ByRef Hive As RegistryHive, ByRef sKey As String) As Boolean
+    Public Function SplitFull(ByVal sFullKey As String, ByRef Hive As RegistryHive, ByRef sKey As String) As Boolean
         Dim sRoot As String = "", sRest As String = ""
         If RootAnadKeys(sFullKey, sRoot, sRest) Then
             RootHive(sRoot, Hive)
@@ -434,15 +434,20 @@ Module Module1
         Dim sFirst As String = If(p < 0, s, s.Substring(0, p))
         Dim Hive As RegistryHive
         If Not RootHive(sFirst, Hive) Then Return False
-        Select Case Hive
-            Case RegistryHive.ClassesRoot : sRoot = "HKEY_CLASSES_ROOT"
-            Case RegistryHive.CurrentUser : sRoot = "HKEY_CURRENT_USER"
-            Case RegistryHive.LocalMachine : sRoot = "HKEY_LOCAL_MACHINE"
-            Case RegistryHive.Users : sRoot = "HKEY_USERS"
-            Case Else : sRoot = "HKEY_CURRENT_CONFIG"
-        End Select
+        sRoot = RootName(Hive)
         sKey = If(p < 0, "", s.Substring(p + 1).Trim("\"c))
         Return True
+    End Function
+
+    ''' <summary>The long name of a hive ("HKEY_CURRENT_USER").</summary>
+    Public Function RootName(ByVal Hive As RegistryHive) As String
+        Select Case Hive
+            Case RegistryHive.ClassesRoot : Return "HKEY_CLASSES_ROOT"
+            Case RegistryHive.CurrentUser : Return "HKEY_CURRENT_USER"
+            Case RegistryHive.LocalMachine : Return "HKEY_LOCAL_MACHINE"
+            Case RegistryHive.Users : Return "HKEY_USERS"
+        End Select
+        Return "HKEY_CURRENT_CONFIG"
     End Function
 
     ''' <summary>The short name of a root ("HKEY_CURRENT_USER" → "HKCU").</summary>

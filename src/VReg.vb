@@ -62,8 +62,7 @@ Public Class VReg
     ''' <summary>Runs the search and returns when every hit has been raised.</summary>
     Public Sub DoSearch()
         StopNow = False
-        Dim iRoot As Integer = Array.IndexOf(New RegistryHive() {RegistryHive.ClassesRoot, RegistryHive.CurrentUser, RegistryHive.LocalMachine, RegistryHive.Users, RegistryHive.CurrentConfig}, CType(RootKey, RegistryHive))
-        sRootName = New String() {"HKEY_CLASSES_ROOT", "HKEY_CURRENT_USER", "HKEY_LOCAL_MACHINE", "HKEY_USERS", "HKEY_CURRENT_CONFIG"}(iRoot)
+        sRootName = Module1.RootName(CType(RootKey, RegistryHive))
         Dim sBase As String = If(SubKey, "").Trim("\"c)
         Try
             Using Root As RegistryKey = RegistryKey.OpenBaseKey(CType(RootKey, RegistryHive), RegistryView.Default)

@@ -4,39 +4,14 @@
 ' in-process; by hand:
 '   csharp -r:WindowsApplication1.exe -e 'WindowsApplication1.ActivationService.Main(new string[]{"http://localhost:8766/activation/"})'
 Public Class ActivationService
-    Private Listener As New System.Net.HttpListener
+    Inherits HttpStandIn
 
     Public Sub New(ByVal sPrefix As String)
-        Listener.Prefixes.Add(sPrefix)
+        MyBase.New(sPrefix)
     End Sub
 
-    Public Sub Start()
-        Listener.Start()
-        Dim t As New System.Threading.Thread(AddressOf Serve)
-        t.IsBackground = True
-        t.Start()
-    End Sub
-
-    Public Sub [Stop]()
-        Listener.Close()
-    End Sub
-
-    Private Sub Serve()
-        Do
-            Dim c As System.Net.HttpListenerContext
-            Try
-                c = Listener.GetContext()
-            Catch
-                Exit Do
-            End Try
-            Try
-                Dim b() As Byte = System.Text.Encoding.UTF8.GetBytes(If(c.Request.QueryString("count") IsNot Nothing, "0", "REFUSED"))
-                c.Response.ContentLength64 = b.Length
-                c.Response.OutputStream.Write(b, 0, b.Length)
-                c.Response.Close()
-            Catch
-            End Try
-        Loop
+    Protected Overrides Sub Answer(ByVal c As System.Net.HttpListenerContext)
+        Reply(c, System.Text.Encoding.UTF8.GetBytes(If(c.Request.QueryString("count") IsNot Nothing, "0", "REFUSED")))
     End Sub
 
     Public Shared Sub Main(ByVal args() As String)

@@ -4,49 +4,24 @@
 ' try by hand (the program's [CheckUPD] Server setting pointing at the same address):
 '   csharp -r:WindowsApplication1.exe -e 'WindowsApplication1.UpdateServer.Main(new string[]{"http://localhost:8765/jcleaner/", "/path/to/folder"})'
 Public Class UpdateServer
-    Private Listener As New System.Net.HttpListener
+    Inherits HttpStandIn
     Private Folder As String
     Private BasePath As String
 
     Public Sub New(ByVal sPrefix As String, ByVal sFolder As String)
+        MyBase.New(sPrefix)
         Folder = sFolder
         BasePath = New Uri(sPrefix).AbsolutePath
-        Listener.Prefixes.Add(sPrefix)
     End Sub
 
-    Public Sub Start()
-        Listener.Start()
-        Dim t As New System.Threading.Thread(AddressOf Serve)
-        t.IsBackground = True
-        t.Start()
-    End Sub
-
-    Public Sub [Stop]()
-        Listener.Close()
-    End Sub
-
-    Private Sub Serve()
-        Do
-            Dim c As System.Net.HttpListenerContext
-            Try
-                c = Listener.GetContext()
-            Catch
-                Exit Do
-            End Try
-            Try
-                Dim sRel As String = Uri.UnescapeDataString(c.Request.Url.AbsolutePath.Substring(BasePath.Length)).Trim("/"c)
-                Dim sFile As String = IO.Path.Combine(Folder, sRel.Replace("/", IO.Path.DirectorySeparatorChar))
-                If sRel <> "" AndAlso IO.File.Exists(sFile) Then
-                    Dim b() As Byte = IO.File.ReadAllBytes(sFile)
-                    c.Response.ContentLength64 = b.Length
-                    c.Response.OutputStream.Write(b, 0, b.Length)
-                Else
-                    c.Response.StatusCode = 404
-                End If
-                c.Response.Close()
-            Catch
-            End Try
-        Loop
+    Protected Overrides Sub Answer(ByVal c As System.Net.HttpListenerContext)
+        Dim sRel As String = Uri.UnescapeDataString(c.Request.Url.AbsolutePath.Substring(BasePath.Length)).Trim("/"c)
+        Dim sFile As String = IO.Path.Combine(Folder, sRel.Replace("/", IO.Path.DirectorySeparatorChar))
+        If sRel <> "" AndAlso IO.File.Exists(sFile) Then
+            Reply(c, IO.File.ReadAllBytes(sFile))
+        Else
+            c.Response.StatusCode = 404
+        End If
     End Sub
 
     Public Shared Sub Main(ByVal args() As String)
