@@ -284,7 +284,7 @@ Partial Public Class Form1
             Exit Sub
         End If
         Form6.Timer1.Enabled = True
-        NumRescan = Val(SettingAPP(34))
+        NumRescan = IIf(SettingAPP(32) = "1", Val(SettingAPP(34)), 0)
         ' Saves SettingAPP entries 4 to 15 (12 values, into TempSet 0 to 11) so the temporary
         ' overrides below can be undone after the scans.
         For CountVC = 4 To 15

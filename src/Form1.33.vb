@@ -21,9 +21,8 @@ Partial Public Class Form1
                 ' ListNotChangeIfLoad is held at 0 during the bulk loop and set back to 1
                 ' afterwards. ListView4_ItemChecked only rewrites its label when it is 1.
                 ListNotChangeIfLoad = 0
-                ' When ToolStripMenuItem17 is checked, each check is mirrored into
-                ' AutoScanErrInitCheck at the same index. That list must hold at least as many
-                ' items as ListView1, in the same order.
+                ' When ToolStripMenuItem17 is checked, each check is mirrored into the
+                ' AutoScanErrInitCheck row keyed by the shown row's Name.
                 If ToolStripMenuItem17.Checked = True Then
                     LV1NotChange = True
                     For i As Integer = 0 To ListView1.Items.Count - 1
@@ -36,12 +35,12 @@ Partial Public Class Form1
                                 ' Tag.ToString needs a non-null Tag on every item.
                                 If Not (ListView1.Items.Item(i).Tag.ToString.Contains("11")) Then
                                     ListView1.Items.Item(i).Checked = True
-                                    AutoScanErrInitCheck.Items.Item(i).Checked = True
+                                    AutoScanErrInitCheck.Items.Item(ListView1.Items.Item(i).Name).Checked = True
                                 End If
                             End If
                         Else
                             ListView1.Items.Item(i).Checked = True
-                            AutoScanErrInitCheck.Items.Item(i).Checked = True
+                            AutoScanErrInitCheck.Items.Item(ListView1.Items.Item(i).Name).Checked = True
                         End If
                     Next
                 Else
@@ -164,7 +163,7 @@ Partial Public Class Form1
                     LV1NotChange = True
                     For i As Integer = 0 To ListView1.Items.Count - 1
                         ListView1.Items.Item(i).Checked = False
-                        AutoScanErrInitCheck.Items.Item(i).Checked = False
+                        AutoScanErrInitCheck.Items.Item(ListView1.Items.Item(i).Name).Checked = False
                     Next
                 Else
                     LV1NotChange = False

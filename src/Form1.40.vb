@@ -211,7 +211,7 @@ Partial Public Class Form1
                 For Each sFile As String In System.IO.Directory.GetFiles(sFolder)
                     Dim sFileName As String = System.IO.Path.GetFileName(sFile)
                     For Each sMask As String In Masks
-                        If LCase(sFileName) Like LCase(sMask) Then
+                        If sMask = "*.*" OrElse LCase(sFileName) Like LCase(sMask) Then
                             Dim sPath As String = sBase & sFileName
                             If Not IsDCIgnored(sPath) Then
                                 If sName = "" Then

@@ -654,6 +654,8 @@ Public Class Form6
                     LinkLabel43.LinkBehavior = LinkBehavior.HoverUnderline
                     LinkLabel2.LinkBehavior = LinkBehavior.HoverUnderline
                     LinkLabel1.LinkBehavior = LinkBehavior.HoverUnderline
+                    Label2.Text = LanguageBD(241)
+                    If ScheduleMode = True And SettingAPP(64) = "1" Then ShowForm6()
                 Else
                     If ScheduleMode = True Then
                         If SettingAPP(64) = "1" Then

@@ -35,7 +35,16 @@ Module Module1
     Public LV_Border_Color As Color = Color.FromArgb(130, 135, 144)
 
     <System.Runtime.InteropServices.DllImportAttribute("uxtheme", EntryPoint:="SetWindowTheme", CharSet:=System.Runtime.InteropServices.CharSet.Unicode)> _
+    Private Function UxThemeSetWindowTheme(ByVal hWnd As System.IntPtr, ByVal textSubAppName As String, ByVal textSubIdList As String) As Integer
+    End Function
+
+    ''' <summary>Themes a control through uxtheme; where uxtheme is absent, returns E_FAIL.</summary>
     Public Function SetWindowTheme(ByVal hWnd As System.IntPtr, ByVal textSubAppName As String, ByVal textSubIdList As String) As Integer
+        Try
+            Return UxThemeSetWindowTheme(hWnd, textSubAppName, textSubIdList)
+        Catch ex As DllNotFoundException
+            Return &H80004005
+        End Try
     End Function
 
     ''' <summary>The folder of the program, ending in "\".</summary>
@@ -184,7 +193,10 @@ Module Module1
         End Try
     End Function
 
-    ''' <summary>Fills sData with the names of a key's subkeys or values; False when the key is missing.</summary>
+    ''' <summary>
+    ''' Fills sData with the names of a key's subkeys or values; False when the key is missing. The
+    ''' key stays open: under Mono, closing it would drop the handles its callers hold on it.
+    ''' </summary>
     Public Function GetRegData(ByVal Hive As RegistryHive, ByVal sKey As String, ByRef sData() As String, ByVal CountType As GetCountType) As Boolean
         Dim k As RegistryKey = OpenKey(Hive, sKey)
         If k Is Nothing Then sData = New String() {} : Return False
@@ -194,8 +206,6 @@ Module Module1
         Catch
             sData = New String() {}
             Return False
-        Finally
-            k.Close()
         End Try
     End Function
 

@@ -99,8 +99,8 @@ Public Class VReg
         Try
             Using k As RegistryKey = Root.OpenSubKey(sPath)
                 If k Is Nothing Then Exit Sub
-                CheckValues(k, sPath, TrN)
                 If RecurseSearch Then Children = k.GetSubKeyNames()
+                CheckValues(k, sPath, TrN)
             End Using
         Catch
         End Try
@@ -109,10 +109,13 @@ Public Class VReg
         Next
     End Sub
 
-    ''' <summary>Raises one hit for each value of the key whose name or data matches.</summary>
+    ''' <summary>
+    ''' Raises one hit for each value of the key whose name or data matches. Every value is read
+    ''' before the first hit is raised: a handler that opens and closes this key drops k under Mono.
+    ''' </summary>
     Private Sub CheckValues(ByVal k As RegistryKey, ByVal sPath As String, ByVal TrN As Integer)
-        If SearchWithoutValue Then Exit Sub
         If (SearchFlags And (SEARCH_FLAGS.VALUE_NAME Or SEARCH_FLAGS.VALUE_VALUE)) = 0 Then Exit Sub
+        Dim Hits As New List(Of Object())
         For Each sValueName As String In k.GetValueNames()
             If StopNow Then Exit Sub
             Dim Kind As RegistryValueKind = k.GetValueKind(sValueName)
@@ -132,7 +135,10 @@ Public Class VReg
             ElseIf (SearchFlags And SEARCH_FLAGS.VALUE_VALUE) <> 0 AndAlso Matches(sData) Then
                 Where = FOUND_WHERE.FOUND_IN_VALUE_VALUE
             End If
-            If Where <> 0 Then Found(sPath, sValueName, sData, Where, Kind.ToString, TrN)
+            If Where <> 0 Then Hits.Add(New Object() {sValueName, sData, Where, Kind.ToString})
+        Next
+        For Each Hit As Object() In Hits
+            Found(sPath, Hit(0), Hit(1), Hit(2), Hit(3), TrN)
         Next
     End Sub
 
