@@ -14,14 +14,15 @@ Public Class DiskCleanerTests
         Dim OldChecks() As String = CType(GlobalVar.ScanFileTypeCheck.Clone, String())
         Dim IgnFile As String = Module1.AppPath(False) & "Data\FSIgnore.jc"
         Dim OldIgn As String = If(File.Exists(IgnFile), File.ReadAllText(IgnFile), Nothing)
+        Dim OldTemp As String = Environment.GetEnvironmentVariable("TEMP")
         Try
             File.WriteAllBytes(T & "/a.tmp", New Byte(122) {})
+            File.WriteAllBytes(T & "/noext", New Byte(2) {})
             File.WriteAllBytes(T & "/b.bak", New Byte(9) {})
             Directory.CreateDirectory(T & "/keep")
             File.WriteAllBytes(T & "/keep/c.tmp", New Byte(4) {})
             GlobalVar.ScanFileTypeCheck(0) = "1"   ' *.tmp
             GlobalVar.ScanFileTypeCheck(7) = "0"   ' *.bak
-            ' A folder on the files/folders ignore list, one "text‡¦‡code" line as Form7 saves it.
             ' A folder on the files/folders ignore list, one "text‡¦‡code" line as Form7 saves it.
             File.AppendAllText(IgnFile, T & "\keep" & "‡¦‡all" & vbCrLf)
             GlobalVar.ScanDiskList = New String() {"soft|0|Applications", "hdrive|1|Hard drives", T & "|1|" & T}
@@ -34,8 +35,14 @@ Public Class DiskCleanerTests
                              Assert.Equal("123", it.Tag.ToString)
                              Assert.True(it.Checked)
                              Assert.EndsWith(" 1 | " & Module1.GetSize(123), f.ToolStripLabel2.Text)
+                             ' Applications only: AppDB's "%TEMP%\*.*" takes every file, one without a dot too.
+                             GlobalVar.ScanDiskList = New String() {"soft|1|Applications", "hdrive|0|Hard drives"}
+                             Environment.SetEnvironmentVariable("TEMP", T)
+                             f.StartDiskCScans()
+                             Assert.Equal({T & "\a.tmp", T & "\b.bak", T & "\noext"}, f.ListView9.Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(1).Text).OrderBy(Function(x) x))
                          End Sub)
         Finally
+            Environment.SetEnvironmentVariable("TEMP", OldTemp)
             GlobalVar.ScanDiskList = OldList
             UiThread.Run(Sub() WindowsApplication1.My.MyProject.Forms.Form1 = Nothing)
             GlobalVar.ScanFileTypeCheck = OldChecks
