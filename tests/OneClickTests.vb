@@ -27,6 +27,9 @@ Public Class OneClickTests
         End Using
     End Sub
 
+    ' An ActiveX fault: its clear (tag 10) asks for a registry rescan (NeedRescanReg).
+    Const Com As String = "CLSID\{JCTest_oneclick_com}"
+
     Private Shared Function RunValue() As Object
         Using k As RegistryKey = Registry.CurrentUser.OpenSubKey(Cv)
             Return If(k Is Nothing, Nothing, k.GetValue(RunName))
@@ -65,17 +68,20 @@ Public Class OneClickTests
         Using k As RegistryKey = Registry.CurrentUser.OpenSubKey(Cv, True)
             If k IsNot Nothing Then k.DeleteValue(RunName, False)
         End Using
+        Registry.ClassesRoot.DeleteSubKeyTree(Com, False)
         Directory.Delete(Path.GetDirectoryName(sConf), True)
     End Sub
 
     <Fact>
     Public Sub OneClickFromTheMenuAutoDeletesSeededFaultAndJunkWithABackup()
-        Dim sConf As String = TempConf("SearchType", "1", "StartPerform", "1", "JRC", "1", "JDC", "1", "JHC", "0", "AutoDel", "1", "SecToADel", "0")
+        Dim sConf As String = TempConf("SearchType", "1", "StartPerform", "1", "JRC", "1", "JDC", "1", "JHC", "0", "AutoDel", "1", "SecToADel", "0", "AutoReScan", "0", "MaxReScan", "2")
+        Iniwork.writeINI(sConf, "ScanRegSetting", "ActiveX/Com", "1", False)
         Dim T As String = Path.GetDirectoryName(sConf)
         Dim OldList() As String = ScanDiskList
         Dim OldChecks() As String = CType(ScanFileTypeCheck.Clone, String())
         Try
             SeedRun()
+            Registry.ClassesRoot.CreateSubKey(Com & "\InprocServer32").SetValue("", "C:\JCTest_oneclick_gone\gone.dll")
             File.WriteAllBytes(T & "/junk.tmp", New Byte(99) {})
             ScanFileTypeCheck(0) = "1"   ' *.tmp
             ScanDiskList = New String() {"soft|0|Applications", "hdrive|1|Hard drives", T & "|1|" & T}
@@ -88,6 +94,9 @@ Public Class OneClickTests
                              UntilCleared(Sub() f.ClickModeToolStripMenuItem.PerformClick())
                          End Sub)
             Assert.Null(RunValue())
+            Assert.Null(Registry.ClassesRoot.OpenSubKey(Com))
+            ' Its clear asked for a rescan, but AutoReScan is off: no rescans allowed (a rescan takes one).
+            Assert.Equal(0, NumRescan)
             Assert.False(File.Exists(T & "/junk.tmp"))
             Assert.Contains(RunName.ToLower, File.ReadAllText(vBackUPpath).ToLower)
             File.Delete(vBackUPpath)
