@@ -195,17 +195,6 @@ Public Class RegistryScanTests
                      End Sub)
     End Sub
 
-    ''' <summary>
-    ''' Form7's buttons end by restyling the list through uxtheme (Windows only); under Mono that
-    ''' call fails after the list and file are done, and the handler has no error handling.
-    ''' </summary>
-    Private Shared Sub Click(ByVal b As ToolStripItem)
-        Try
-            b.PerformClick()
-        Catch ex As DllNotFoundException
-        End Try
-    End Sub
-
     <Fact>
     Public Sub IgnoreListWindowAddsListsAndDeletesPaths()
         UiThread.Run(Sub()
@@ -220,7 +209,7 @@ Public Class RegistryScanTests
                              F7 = WindowsApplication1.My.MyProject.Forms.Form7
                              F7.Show()
                              F7.TextBox1.Text = sPath
-                             Click(F7.ToolStripButton4)
+                             F7.ToolStripButton4.PerformClick()
                              Assert.Equal(sPath, F7.ListView1.Items(0).Text)
                              F7.Dispose()
                              ' Opened again, the list comes from the file.
@@ -229,7 +218,7 @@ Public Class RegistryScanTests
                              Assert.Equal(1, F7.ListView1.Items.Count)
                              Assert.Equal(sPath, F7.ListView1.Items(0).Text)
                              F7.ListView1.Items(0).Checked = True
-                             Click(F7.ToolStripButton1)
+                             F7.ToolStripButton1.PerformClick()
                              Assert.Equal(0, F7.ListView1.Items.Count)
                              Assert.False(File.Exists(sFile))
                          Finally

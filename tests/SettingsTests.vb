@@ -66,6 +66,45 @@ Public Class SettingsTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' The header's Settings button, the UI page's spacing and H/S/L sliders moved (Scroll raised as a
+    ''' drag does), then Back: the tabs return, the panels go home and Config.set holds IX and HH/HS/HL.
+    ''' </summary>
+    <Fact>
+    Public Sub SettingsViewReturnsToTheTabsAndSavesSpacingAndTint()
+        Dim sFile As String = TempConf()
+        Dim Vals() As String = {"5", "10", "5", "-2"}
+        Dim Fire As Action(Of Control, String) = Sub(c, m) c.GetType.GetMethod(m, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(c, {EventArgs.Empty})
+        Try
+            UiThread.Run(Sub()
+                             Dim f As Form1 = WindowsApplication1.My.MyProject.Forms.Form1
+                             Dim F14 As Form14 = WindowsApplication1.My.MyProject.Forms.Form14
+                             Try
+                                 f.Show()
+                                 f.Button6.PerformClick()
+                                 Assert.False(f.TabControl1.Visible)
+                                 Fire(F14.LinkLabel3, "OnClick")
+                                 Dim Bars() As TrackBar = {F14.TrackBar7, F14.TrackBar1, F14.TrackBar2, F14.TrackBar3}
+                                 For i As Integer = 0 To 3
+                                     Bars(i).Value = Vals(i)
+                                     Fire(Bars(i), "OnScroll")
+                                 Next
+                                 f.Button9.PerformClick()
+                                 Assert.True(f.TabControl1.Visible And f.ToolStrip1.Visible)
+                                 Assert.Same(F14, F14.GroupBox1.Parent)
+                             Finally
+                                 SettingAPP(100) = "0"
+                                 f.Dispose()
+                                 F14.Dispose()
+                             End Try
+                         End Sub)
+            Assert.Equal(Vals, {"IX", "HH", "HS", "HL"}.Select(Function(k) Iniwork.sGetINI(sFile, "UI", k, "")))
+        Finally
+            Done(sFile)
+            UiThread.Run(Sub() WindowsApplication1.My.MyProject.Forms.Form1.GetSettings())
+        End Try
+    End Sub
+
     ''' <summary>A .lng file in the language folder is listed, chosen on the general page, relabels a label and is saved.</summary>
     <Fact>
     Public Sub ALanguageFileIsListedChosenAndRelabels()
