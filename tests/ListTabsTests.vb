@@ -1,6 +1,5 @@
 ''' <summary>The history (ListView7), software keys (ListView3) and uninstaller (ListView5) tabs of Form1.</summary>
 Public Class ListTabsTests
-    Const HistRoot As String = "Software\JCTest_lists8_History"
     Const SoftRoot As String = "Software\JCTest_lists8_Soft"
     Const UnKey As String = "SOFTWARE\Microsoft\Windows\CurrentVersion\Uninstall\"
 
@@ -42,15 +41,13 @@ Public Class ListTabsTests
 
     <Fact>
     Public Sub HistoryScanListsRecentFilesAndCleanLeavesABackupAndRemovesThem()
-        ' The scan's lists are fixed keys of Windows programs, which tests may not write; the test's
-        ' own recent-file list is searched as the scan searches Paint's (FindRegHistory, value names
-        ' "File"), at the moment the scan moves on to WordPad, so its rows come out under Paint.
-        Dim sList = HistRoot & "\Recent File List"
-        Registry.CurrentUser.DeleteSubKeyTree(HistRoot, False)
+        ' An Open/Save dialog list of the test's own under ComDlg32, searched as the scan searches
+        ' every list there (recursive, every value name and data).
+        Dim sList = "Software\Microsoft\Windows\CurrentVersion\Explorer\ComDlg32\OpenSaveMRU\JCTest_lists8"
         Using k = Registry.CurrentUser.CreateSubKey(sList)
-            k.SetValue("File1", "C:\JCTest\one.txt")
-            k.SetValue("File2", "C:\JCTest\two.txt")
-            k.SetValue("Settings", "kept")
+            k.SetValue("a", "C:\JCTest\one.txt")
+            k.SetValue("b", "C:\JCTest\two.txt")
+            k.SetValue("MRUList", "ba")
         End Using
         Dim SavedChecks = CType(ScanHistoryCheck.Clone(), String())
         Dim SavedBackup = SettingAPP(23)
@@ -59,52 +56,39 @@ Public Class ListTabsTests
             OnForm1(Sub(f)
                              SelectTab(f, 2)
                              For i As Integer = 0 To 34
-                                 ScanHistoryCheck(i) = If(i = 10 Or i = 11, "1", "0")
+                                 ScanHistoryCheck(i) = If(i = 1, "1", "0")
                              Next
-                             Dim Injected As Boolean = False
-                             Dim h As EventHandler = Sub(s, e)
-                                                         If Not Injected And f.Label27.Text = ScanHistoryList(11) Then
-                                                             Injected = True
-                                                             f.FindRegHistory(RegistryHive.CurrentUser, sList, VReg.SEARCH_FLAGS.VALUE_NAME, "File", False, True, False)
-                                                         End If
-                                                     End Sub
-                             AddHandler f.Label27.TextChanged, h
-                             Try
-                                 f.Button40.PerformClick()
-                             Finally
-                                 RemoveHandler f.Label27.TextChanged, h
-                             End Try
-                             Assert.True(Injected)
+                             f.Button40.PerformClick()
                              Assert.Equal(LanguageBD(147), f.Button40.Text)
                              Assert.False(f.ProgressBar5.Visible)
                              Dim Mine As New List(Of ListViewItem)
                              For Each it As ListViewItem In f.ListView7.Items
                                  If LCase(it.SubItems(3).Text) = LCase("HKEY_CURRENT_USER\" & sList) Then Mine.Add(it) Else it.Checked = False
                              Next
-                             Assert.Equal({"File1", "File2"}, Mine.Select(Function(it) it.SubItems(1).Text).OrderBy(Function(x) x).ToArray)
+                             Assert.Equal({"MRUList", "a", "b"}, Mine.Select(Function(it) it.SubItems(1).Text).OrderBy(Function(x) x, StringComparer.Ordinal).ToArray)
                              Assert.All(Mine, Sub(it)
-                                                  Assert.Equal("Paint", it.Text)
+                                                  Assert.Equal(ScanHistoryList(1), it.Text)
                                                   Assert.True(it.Checked)
                                               End Sub)
-                             Assert.Equal("C:\JCTest\one.txt", Mine.First(Function(it) it.SubItems(1).Text = "File1").SubItems(2).Text)
+                             Assert.Equal("C:\JCTest\one.txt", Mine.First(Function(it) it.SubItems(1).Text = "a").SubItems(2).Text)
 
                              ' Clean, with the history backup on.
                              SettingAPP(23) = "1"
                              f.ToolStripButton1.PerformClick()
                              Assert.Equal(0, f.ListView7.CheckedItems.Count)
                          End Sub)
-            Assert.Equal({"Settings"}, ValueNames(sList))
+            Assert.Empty(ValueNames(sList))
             Dim Made = Backups("History List").Except(Before).ToArray
             Assert.Single(Made)
             Dim Text = File.ReadAllText(Made(0))
             File.Delete(Made(0))
-            Assert.Contains("Count=2", Text)
-            Assert.Contains("Name=File1", Text)
+            Assert.Contains("Count=3", Text)
+            Assert.Contains("Name=a", Text)
             Assert.Contains("Data=C:\JCTest\two.txt", Text)
         Finally
             ScanHistoryCheck = SavedChecks
             SettingAPP(23) = SavedBackup
-            Registry.CurrentUser.DeleteSubKeyTree(HistRoot, False)
+            Registry.CurrentUser.DeleteSubKeyTree(sList, False)
         End Try
     End Sub
 

@@ -18,6 +18,11 @@ Public Class RegistryScanTests
         New Object() {Registry.ClassesRoot, N & "ftype\DefaultIcon", "", Missing & "gone.ico"},
         New Object() {Registry.CurrentUser, Cv & "App Paths\" & N & "app.exe", "", Missing & "app.exe"},
         New Object() {Registry.CurrentUser, Cv & "Run", N & "run", Missing & "run.exe"},
+        New Object() {Registry.CurrentUser, Cv & "Run", N & "run2", Missing & "run2.exe"},
+        New Object() {Registry.CurrentUser, Cv & "Run", N & "run3", Missing & "run3.exe"},
+        New Object() {Registry.ClassesRoot, "Applications\" & N & "okapp.exe", Nothing, Nothing},
+        New Object() {Registry.CurrentUser, Cv & "Explorer\FileExts\." & N & "okext\OpenWithList", "a", N & "okapp.exe"},
+        New Object() {Registry.CurrentUser, Cv & "Explorer\FileExts\." & N & "badext\OpenWithList", "a", N & "goneapp.exe"},
         New Object() {Registry.CurrentUser, Cv & "Uninstall\" & N & "unins", "UninstallString", Missing & "unins000.exe"},
         New Object() {Registry.CurrentUser, Cv & "Explorer\MenuOrder\Start Menu2\Programs\" & N & "menu", Nothing, Nothing},
         New Object() {Registry.CurrentUser, Cv & "Explorer\FileExts\." & N & "hist", Nothing, Nothing},
@@ -115,8 +120,41 @@ Public Class RegistryScanTests
                                  If Not f.ListView1.Items.Cast(Of ListViewItem).Any(Function(it) Has(it, k) AndAlso CInt(it.Tag) = t) Then Lost.Add(k & "/" & t)
                              Next
                              Assert.True(Lost.Count = 0, "not listed in its category: " & String.Join(", ", Lost) & " rows: " & String.Join(" | ", f.ListView1.Items.Cast(Of ListViewItem).Where(Function(it) Has(it, N)).Select(Function(it) it.Text & ";" & it.SubItems(1).Text & ";" & it.SubItems(2).Text & ";" & CStr(it.Tag))))
+                             ' Every faulty value of one key, each with its data.
+                             For Each sName As String In {"run", "run2", "run3"}
+                                 Dim it As ListViewItem = f.ListView1.Items.Cast(Of ListViewItem).Single(Function(x) x.Text = N & sName)
+                                 Assert.Equal(Missing & sName & ".exe", it.SubItems(1).Text)
+                             Next
+                             ' An OpenWithList naming a registered application is kept; one naming a missing one is listed.
+                             Assert.Null(Row(f, N & "okext"))
+                             Assert.Equal(161, CInt(Row(f, N & "badext").Tag))
                              Assert.Equal(f.ListView1.Items.Count, f.AutoScanErrInitCheck.Items.Count)
                              Assert.Contains(CStr(f.ListView1.Items.Count), f.ToolStripLabel1.Text)
+                         Finally
+                             Unseed()
+                         End Try
+                     End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub SelectAllAfterASortTicksTheHiddenRowOfEachShownRow()
+        UiThread.Run(Sub()
+                         Seed()
+                         Try
+                             ' Shown, so Form1_Load makes the sortable column headers.
+                             WindowsApplication1.My.MyProject.Forms.Form1.Show()
+                             Dim f As Form1 = Scan()
+                             f.TabControl1.SelectedIndex = 0
+                             Dim Flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+                             GetType(Button).GetMethod("OnClick", Flags).Invoke(f.Button15, {EventArgs.Empty})
+                             ' A click on the Value Name header sorts the shown list only.
+                             GetType(ListView).GetMethod("OnColumnClick", Flags).Invoke(f.ListView1, {New ColumnClickEventArgs(0)})
+                             f.ToolStripButton6.PerformClick()
+                             f.ToolStripButton5.PerformClick()
+                             Assert.Contains(f.ListView1.Items.Cast(Of ListViewItem), Function(it) Not it.Checked)
+                             For Each it As ListViewItem In f.ListView1.Items
+                                 Assert.Equal(it.Checked, f.AutoScanErrInitCheck.Items(it.Name).Checked)
+                             Next
                          Finally
                              Unseed()
                          End Try
