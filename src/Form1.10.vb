@@ -241,7 +241,7 @@ Partial Public Class Form1
                 LinkLabel2.Visible = True
             End If
 
-            If Array.Find(GlobalVar.JAppCMD, Function(s As String) s.ToLower().Trim().EndsWith("scan")) = -1 Then
+            If Array.Find(GlobalVar.JAppCMD, Function(s As String) s.ToLower().Trim().EndsWith("scan")) IsNot Nothing Then
                 ' i is reused here as a flag. It becomes 1 when -regscan, -diskscan or
                 ' -historyscan is present, and only then does a command-line scan start.
                 i = 0
