@@ -93,7 +93,7 @@ Partial Public Class Form1
         End If
         Exit Sub
 L2:
-        AutoScanErrInitCheck.Items(i).Checked = False
+        If AutoScanErrInitCheck.Items.ContainsKey(i.ToString) Then AutoScanErrInitCheck.Items(i.ToString).Checked = False
     End Sub
 
     Private Sub ListView1_ItemChecked(ByVal sender As Object, ByVal e As System.Windows.Forms.ItemCheckedEventArgs) Handles ListView1.ItemChecked
@@ -522,6 +522,7 @@ L2:
 
         End If
 
+        If Key2 IsNot Nothing Then Key2.Close()
         If (typ1 > 0) Or (typ2 > 0) Then InitOthersRegObect = True Else InitOthersRegObect = False
     End Function
 
