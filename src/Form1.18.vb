@@ -21,8 +21,8 @@ Partial Public Class Form1
                 Dim entry As String
                 entry = sGetINI(LangPath + "\" + CurLang, "AppDB", i.ToString, "")
 
-                ' Blank or whitespace-only translations leave the slot's current value unchanged.
-                If Trim(entry) <> "" Then LanguageAPP(i) = entry
+                ' Blank or whitespace-only translations clear the slot.
+                If Trim(entry) <> "" Then LanguageAPP(i) = entry Else LanguageAPP(i) = ""
 
             Next i
         End If
