@@ -81,7 +81,7 @@ Partial Public Class Form1
                           InitKey(ERegistryPossibleRoots.HKEY_CLASSES_ROOT, AutoScanErrInitCheck.Items(ErrorPos).SubItems(0).Text + "\InprocServer") Or
                           InitKey(ERegistryPossibleRoots.HKEY_CLASSES_ROOT, AutoScanErrInitCheck.Items(ErrorPos).SubItems(0).Text + "\DefaultIcon") Or
                           InitKey(ERegistryPossibleRoots.HKEY_CLASSES_ROOT, AutoScanErrInitCheck.Items(ErrorPos).SubItems(0).Text + "\Shell") Or
-                          InitKey(ERegistryPossibleRoots.HKEY_CLASSES_ROOT, AutoScanErrInitCheck.Items(ErrorPos).SubItems(0).Text + "\shallex") Or
+                          InitKey(ERegistryPossibleRoots.HKEY_CLASSES_ROOT, AutoScanErrInitCheck.Items(ErrorPos).SubItems(0).Text + "\shellex") Or
                           InitKey(ERegistryPossibleRoots.HKEY_CLASSES_ROOT, AutoScanErrInitCheck.Items(ErrorPos).SubItems(0).Text + "\ToolboxBitmap32") Or
                           InitKey(ERegistryPossibleRoots.HKEY_CLASSES_ROOT, AutoScanErrInitCheck.Items(ErrorPos).SubItems(0).Text + "\TypeLib") Or
                             InitKey(ERegistryPossibleRoots.HKEY_CLASSES_ROOT, AutoScanErrInitCheck.Items(ErrorPos).SubItems(0).Text + "\PropertySheetHandlers") Or
