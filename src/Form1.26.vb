@@ -340,7 +340,12 @@ Partial Public Class Form1
         ' the first image of ImageList2 stands in.
         If InitFileEX(StartupPathParser) = True Then
             Jicon = Icon.ExtractAssociatedIcon(StartupPathParser)
-            ImageList5ForSrartUp.Images.Add(Jicon.ToBitmap)
+            If Jicon Is Nothing Then
+                ImageList5ForSrartUp.Images.Add(ImageList2.Images(0))
+            Else
+                ImageList5ForSrartUp.Images.Add(Jicon.ToBitmap)
+                Jicon.Dispose()
+            End If
         Else
             ImageList5ForSrartUp.Images.Add(ImageList2.Images(0))
         End If

@@ -65,7 +65,9 @@ Partial Public Class Form1
                 Next
                 Try
                     If InitFileEX(CorectStr(sFile)) Then
-                        ImageList5ForSrartUp.Images.Add(Icon.ExtractAssociatedIcon(CorectStr(sFile)).ToBitmap)
+                        Using Jicon As Icon = Icon.ExtractAssociatedIcon(CorectStr(sFile))
+                            ImageList5ForSrartUp.Images.Add(Jicon.ToBitmap)
+                        End Using
                     Else
                         ImageList5ForSrartUp.Images.Add(ImageList2.Images(0))
                     End If
@@ -110,8 +112,11 @@ Partial Public Class Form1
                 If LCase(System.IO.Path.GetExtension(sFile)) = ".lnk" Then
                     sTarget = CreateObject("WScript.Shell").CreateShortcut(sFile).TargetPath
                 End If
-                If InitFileEX(CorectStr(sTarget)) Then
-                    ImageList5ForSrartUp.Images.Add(Icon.ExtractAssociatedIcon(CorectStr(sTarget)).ToBitmap)
+                Dim Jicon As Icon = Nothing
+                If InitFileEX(CorectStr(sTarget)) Then Jicon = Icon.ExtractAssociatedIcon(CorectStr(sTarget))
+                If Jicon IsNot Nothing Then
+                    ImageList5ForSrartUp.Images.Add(Jicon.ToBitmap)
+                    Jicon.Dispose()
                 Else
                     ImageList5ForSrartUp.Images.Add(ImageList2.Images(0))
                 End If
