@@ -305,7 +305,7 @@ Partial Public Class Form1
 
             If vFoundicoCheckEL2 = 1 Then
                 If Len(ProgisMSInew2) > 0 Then
-                    Reg1 = Module1.GetRegValue(RegRoot2, ProgisMSInew2, "DisplayName", rt)
+                    Reg1 = Module1.GetRegValue(Microsoft.Win32.RegistryHive.LocalMachine, ProgisMSInew2, "DisplayName", rt)
 
                     If rt = 0 Then
 
