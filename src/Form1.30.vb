@@ -52,6 +52,7 @@ Partial Public Class Form1
             ' progress cleanup after the loop.
             If StopDelFile = 1 Then Exit For
             If ListView9.Items(intDel).Checked Then
+                Dim blnNotDeleted As Boolean = False
                 If ListView9.Items(intDel).SubItems(1).Tag = "Recycle Bin" Then
                     ClearRecycleBin()
                 Else
@@ -66,8 +67,9 @@ Partial Public Class Form1
                         ' raises an error that is skipped, and the other call does the work.
                         System.IO.File.Delete(strPatch)
                         ' ThrowIfDirectoryNonEmpty leaves a folder that still has contents in
-                        ' place; the error is skipped and the row is still removed below.
+                        ' place; the error is skipped and the row is then kept below.
                         My.Computer.FileSystem.DeleteDirectory(strPatch, FileIO.DeleteDirectoryOption.ThrowIfDirectoryNonEmpty)
+                        blnNotDeleted = System.IO.File.Exists(strPatch) Or System.IO.Directory.Exists(strPatch)
                         ' A Tag of "True" also removes parent folders emptied by this delete.
                         ' There is at most one pass per path segment, e.g. "C:\a\b\x.tmp" gives 4.
                         ' The walk stops at the first parent that is a system path, is not empty,
@@ -95,25 +97,27 @@ Partial Public Class Form1
                         End If
                     End If
                 End If
-                ' The three totals follow the rows removed from the list, whether or not a delete
-                ' call raised an error.
+                ' The three totals follow the rows removed from the list; a path still on disk
+                ' keeps its row and its size.
+                If Not blnNotDeleted Then
                 DiskClrAllsize -= Val(ListView9.Items(intDel).Tag)
                 DiskClrAllSelSize -= Val(ListView9.Items(intDel).Tag)
                 AllSizeF -= Val(ListView9.Items(intDel).Tag)
 
                 ' The row is removed only after its Tag has been read for the totals above.
                 ListView9.Items.RemoveAt(intDel)
+                End If
                 ProgressBar6.Value = ProgressBar6.Value + 1
                 ProgressBSleep = ProgressBSleep + 1
-                ' With 49 or more checked rows, PerformStep runs only every fifth row. For
-                ' example, 100 rows give 20 extra steps.
+                ' With 49 or more checked rows, the bar repaints only every fifth row. For
+                ' example, 100 rows give 20 repaints.
                 If ProgressBar6.Maximum > 49 Then
                     If ProgressBSleep >= 5 Then
-                        ProgressBar6.PerformStep()
+                        ProgressBar6.Refresh()
                         ProgressBSleep = 0
                     End If
                 Else
-                    ProgressBar6.PerformStep()
+                    ProgressBar6.Refresh()
                 End If
             End If
         Next intDel
