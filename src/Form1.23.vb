@@ -444,16 +444,16 @@ Partial Public Class Form1
 				End If
 		End Select
 		ListView1.EndUpdate()
-		ListView1.PerformLayout()
+		ListView1.ResumeLayout()
 		ListView3.EndUpdate()
-		ListView3.PerformLayout()
+		ListView3.ResumeLayout()
 		ListView4.EndUpdate()
-		ListView4.PerformLayout()
+		ListView4.ResumeLayout()
 		ListView5.EndUpdate()
-		ListView5.PerformLayout()
+		ListView5.ResumeLayout()
 		ListView7.EndUpdate()
-		ListView7.PerformLayout()
+		ListView7.ResumeLayout()
 		ListView9.EndUpdate()
-		ListView9.PerformLayout()
+		ListView9.ResumeLayout()
 	End Function
 End Class

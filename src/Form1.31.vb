@@ -230,7 +230,7 @@ Partial Public Class Form1
                     Next
                 End If
                 ListView1.EndUpdate()
-                ListView1.PerformLayout()
+                ListView1.ResumeLayout()
                 ListNotChangeIfLoad = 1
             End If
         End If
