@@ -137,10 +137,12 @@ Partial Public Class Form1
         BtnNormal = New Bitmap(100, 100)
         Dim graphic = Graphics.FromImage(BtnNormal)
         graphic.Clear(Color.FromArgb(251, 251, 251))
+        graphic.Dispose()
         BtnMove = New Bitmap(100, 100)
 
         graphic = Graphics.FromImage(BtnMove)
         graphic.Clear(Color.FromArgb(243, 243, 243))
+        graphic.Dispose()
         BtnIcon = My.Resources.Find2
         BtnFontColor = Color.Black
 
