@@ -150,8 +150,14 @@ Partial Public Class Form1
                     If d(4) = "1" Then
 
                         If InitFileEX(CorectStr(d(2))) Then
+                            filePath = Nothing
                             filePath = Icon.ExtractAssociatedIcon(CorectStr(d(2)))
-                            ImageList5ForSrartUp.Images.Add(filePath.ToBitmap)
+                            If filePath IsNot Nothing Then
+                                ImageList5ForSrartUp.Images.Add(filePath.ToBitmap)
+                                filePath.Dispose()
+                            Else
+                                ImageList5ForSrartUp.Images.Add(ImageList2.Images(0))
+                            End If
                         Else
                             ImageList5ForSrartUp.Images.Add(ImageList2.Images(0))
                         End If
