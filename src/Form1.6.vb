@@ -51,7 +51,7 @@ Partial Public Class Form1
                             End If
                         Else
                             If LCase(SvalueNames) = "uninstallstring" Then
-                                If LCase(SvalueNames).IndexOf("msiexec") <> 0 Then
+                                If LCase(SVALUE).IndexOf("msiexec") <> -1 Then
                                     'tāpat kā igo windows instalijām 
                                     If InitKey(ERegistryPossibleRoots.HKEY_CLASSES_ROOT, "Installer\Products\" & decodeMSI(CStr(ReturnGuidFromSTR((SVALUE))))) = True Then
                                         If InitFileEX2(CorectStr(GetRegValue(CInt(RegistryHive.ClassesRoot), INSTALERD(i) & "\Products\" & decodeMSI(CStr(ReturnGuidFromSTR((SVALUE)))), "Transforms"))) Then Exit Function
@@ -124,7 +124,7 @@ Partial Public Class Form1
                             End If
                         Else
                             If LCase(SvalueNames) = "uninstallstring" Then
-                                If LCase(SvalueNames).IndexOf("msiexec") <> 0 Then
+                                If LCase(SVALUE).IndexOf("msiexec") <> -1 Then
                                     'tāpat kā igo windows instalijām 
                                     If InitKey(ERegistryPossibleRoots.HKEY_CLASSES_ROOT, "Installer\Products\" & decodeMSI(CStr(ReturnGuidFromSTR((SVALUE))))) = True Then
                                         If InitFileEX2(CorectStr(GetRegValue(CInt(RegistryHive.ClassesRoot), INSTALERD(i) & "\Products\" & decodeMSI(CStr(ReturnGuidFromSTR((SVALUE)))), "Transforms"))) Then Exit Function
