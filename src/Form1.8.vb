@@ -975,7 +975,7 @@ Partial Public Class Form1
                 If CheckKeyExist(ERegistryPossibleRoots.HKEY_CLASSES_ROOT, SKey & "\" & "shellex") Then
                     If InitOthersRegObect("HKEY_CLASSES_ROOT", SKey & "\" & "shellex", False, 2) = False Then
                         ListViewName = ListView1
-                        AddItem(GetShotAXkey(SKey, 2), Warning, RootKey & "\" & SKey & "\" & "shellex", LanguageBD(50), 10)
+                        AddItem(GetShotAXkey(SKey, 2), "", RootKey & "\" & SKey & "\" & "shellex", LanguageBD(50), 10)
                     Else
                         ShellEX_COM(SKey & "\" & "shellex")
                     End If
