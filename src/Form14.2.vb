@@ -126,8 +126,9 @@ Partial Public Class Form14
                 If ComboBox7.Items.Count <= 0 Then ComboBox7.Items.Add("1")
 
                 ' Setting 20 is used directly as the list index, not as the text. A value of 3
-                ' selects index 3, whose text is " 4". Values outside 1 to 7 fall back to index 0.
-                If Val(SettingAPP(20)) > 0 And Val(SettingAPP(20)) < 8 Then
+                ' selects index 3, whose text is " 4". Values outside 1 to 7, or past the last
+                ' entry, fall back to index 0.
+                If Val(SettingAPP(20)) > 0 And Val(SettingAPP(20)) < 8 And Val(SettingAPP(20)) < ComboBox7.Items.Count Then
                     ComboBox7.SelectedIndex = Val(SettingAPP(20))
                 Else
                     ComboBox7.SelectedIndex = 0
@@ -142,6 +143,7 @@ Partial Public Class Form14
                 If RefreshListAfrerUPD = True Then
                     RefreshListAfrerUPD = False
                     TreeView1.ImageList.Images.Clear()
+                    TreeView1.ImageList.Dispose()
                     TreeView1.Nodes.Clear()
                 Else
                     If PageSetIsLoad(2) = 1 Then
@@ -244,6 +246,7 @@ Partial Public Class Form14
                                         sLang(1) = ""
                                     End If
                                     iApp = LCase(.App_id)
+                                    iData = ""
                                     If sLang(0).Trim.Length > 0 Then
 
                                         ' The language index is used only if it lies inside
