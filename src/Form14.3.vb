@@ -213,6 +213,7 @@ Partial Public Class Form14
                     CheckBox36.Enabled = False
                     NumericUpDown2.Enabled = False
                     Label62.Enabled = False
+                    Label59.Enabled = False
                 End If
 
                 ' This runs after the CheckBox32 block, so NumericUpDown2 and Label62 end up
@@ -282,6 +283,7 @@ Partial Public Class Form14
                     CheckBox36.Enabled = False
                     NumericUpDown2.Enabled = False
                     Label62.Enabled = False
+                    Label59.Enabled = False
                 End If
 
                 ' Same rule for the schedule page: NumericUpDown2 stays enabled only when
@@ -607,6 +609,7 @@ Partial Public Class Form14
                         ' bState is always True, so this case acts as Case True.
                         Case bState
                             ' The theme is applied to a list view only when it holds items.
+                            RetR = ListLVDefStyle14(0)
                             If ListView1.Items.Count > 0 Then
                                 SetWindowTheme(ListView1.Handle, "explorer", Nothing)
                                 RetR = ListLVDefStyle14(0) Or 32 Or 65536
@@ -621,6 +624,7 @@ Partial Public Class Form14
                             SetWindowTheme(ListView8.Handle, "", Nothing)
                             RetR = ListLVDefStyle14(8)
                         Case bState
+                            RetR = ListLVDefStyle14(8)
                             If ListView8.Items.Count > 0 Then
                                 SetWindowTheme(ListView8.Handle, "explorer", Nothing)
                                 RetR = ListLVDefStyle14(8) Or 65536
