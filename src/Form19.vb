@@ -57,6 +57,7 @@ Public Class Form19
             ' If the task already exists, the dialog opens locked in the running state.
             If WTask.InitTask("JCleaner_schedule", "\") Then
                 Label4.Text = LngBD(5)
+                Label4.Left = CInt(Me.Width / 2 - Label4.Width / 2)
                 ComboBox1.Enabled = False
                 ComboBox2.Enabled = False
                 Jtime.Enabled = False
