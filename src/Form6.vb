@@ -51,6 +51,7 @@ Public Class Form6
                         Label3.Visible = False
                         Label2.Text = LanguageBD(241)
                         NowIsScanProcess = False
+                        CurAutoOperation = 3
                         OneClickAutoDelete()
                     End If
                 End If
@@ -697,6 +698,7 @@ Public Class Form6
             ' 3 marks the countdown as done. Button10 has no case for it, so Stop does nothing
             ' afterwards.
             CurAutoOperation = 3
+            NowIsScanProcess = False
         End If
     End Sub
 
