@@ -387,6 +387,7 @@ return1:
 
     Private Sub ListView1_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles _
         ListView1.MouseClick
+        If CurentIgnoreType <> 2 Then Exit Sub
         If ListView1.SelectedItems.Count <> 1 Then Exit Sub
         ' Delete is offered only for a single selected user type past index 7.
         If ListView1.SelectedIndices.Item(0) > 7 Then
@@ -428,6 +429,7 @@ return1:
         On Error Resume Next
         ' Changes are saved only when AppLoadComplete equals 7.
         If AppLoadComplete <> 7 Then Exit Sub
+        If CurentIgnoreType <> 2 Then Exit Sub
         ' ItemCheck fires before the state changes, so e.NewValue is stored rather than Checked.
         If e.Index <= 7 Then
             ' Built-in types are keyed by index plus 10000. For example, item 3 is saved as
