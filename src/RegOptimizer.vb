@@ -67,6 +67,7 @@ Module RegOptimizer
 
     Const SE_LOAD_DRIVER_NAME As String = "SeLoadDriverPrivilege"
 	Const REG_FORCE_RESTORE As Integer = 8
+	Const REG_STANDARD_FORMAT As Integer = 1
 	Const KEY_WOW64_32KEY As Integer = &H200
 	Const KEY_WOW64_64KEY As Integer = &H100
 	Const KEY_WOW64_RES As Integer = &H300
@@ -147,7 +148,8 @@ Module RegOptimizer
 
 	''' <summary>
 	''' Writes the key sKeyName under lPredefinedKey to a hive file at sFileName. The result is
-	''' False when a privilege cannot be enabled or a runtime error is raised, and True otherwise.
+	''' False when a privilege cannot be enabled, the key cannot be saved or a runtime error is
+	''' raised, and True otherwise.
 	''' </summary>
 	Function SaveKey(ByVal sKeyName As String, ByVal sFileName As String, ByVal lPredefinedKey As Integer) As Boolean
         ' Get sFileName from sKeyName in lPredefinedKey and output into sFileName path
@@ -160,6 +162,7 @@ Module RegOptimizer
         lRetVal = RegOpenKeyEx(lPredefinedKey, sKeyName, 0, KEY_READ, hCurKey)
         ' Does the key exist? If so, get appropriate privileges, else don't bother
         If (lRetVal = 0) Then
+            RegCloseKey(hCurKey)
             ' Get privileges
             If Not EnablePrivilege(SE_BACKUP_NAME) Then GoTo PROC_EXIT
             ' Open the key
@@ -179,11 +182,11 @@ Module RegOptimizer
             ' deleted first.
             FileSystem.Kill((sFileName))
         End If
-        lRetVal = RegSaveKeyEX(hCurKey, sFileName, 0, REG_FORCE_RESTORE)
+        lRetVal = RegSaveKeyEX(hCurKey, sFileName, 0, REG_STANDARD_FORMAT)
 
         ' Close the key
         RegCloseKey(hCurKey)
-        SaveKey = True
+        SaveKey = (lRetVal = 0)
 
 PROC_EXIT:
         Exit Function
@@ -210,6 +213,7 @@ PROC_ERR:
 		' with only WRITE_OWNER access.
 		lRetVal = RegOpenKeyEx(lPredefinedKey, sKeyName, 0, KEY_ALL_ACCESS Or KEY_WOW64_64KEY, hCurKey)
 		If (lRetVal = 0) Then
+			RegCloseKey(hCurKey)
 			If Not EnablePrivilege(SE_RESTORE_NAME) Then GoTo PROC_EXIT
 			lRetVal = RegOpenKeyEx(lPredefinedKey, sKeyName, 0, KEY_ALL_ACCESS Or KEY_WOW64_64KEY, hCurKey)
 		Else
@@ -219,6 +223,7 @@ PROC_ERR:
 		End If
 		' vbNullString as the subkey means the opened key itself is replaced.
 		lRetVal = RegReplaceKey(hCurKey, vbNullString, sNewFileName, sOldFileName)
+		ReplaceKey = (lRetVal = 0)
 
         ' Close key(s)
         RegCloseKey(hCurKey)
@@ -239,14 +244,15 @@ PROC_EXIT:
 
 Retval = OpenProcessToken(GetCurrentProcess(), TOKEN_ALL_ACCESS, hToken)
 If Retval = 0 Then Exit Function
-If Err.LastDllError <> 0 AndAlso Err.LastDllError <> 183 Then Exit Function 'Both "no error" and "object already exists" = OK
+If Err.LastDllError <> 0 AndAlso Err.LastDllError <> 183 Then CloseHandle(hToken) : Exit Function 'Both "no error" and "object already exists" = OK
 Retval = LookupPrivilegeValue(vbNullString, seName, tokenLuid)
-If Retval = 0 Then Exit Function
+If Retval = 0 Then CloseHandle(hToken) : Exit Function
 tp.PrivilegeCount = 1
 tp.Privileges.Attributes = SE_PRIVILEGE_ENABLED
 tp.Privileges.pLuid = tokenLuid
 ' The previous state of the privilege is written to tp_prev.
-EnablePrivilege = (AdjustTokenPrivileges(hToken, 0&, tp, 16, tp_prev, tp_prev_size) <> 0)
+EnablePrivilege = (AdjustTokenPrivileges(hToken, 0&, tp, 16, tp_prev, tp_prev_size) <> 0) AndAlso Err.LastDllError = 0
+CloseHandle(hToken)
 
 End Function
 
@@ -257,7 +263,7 @@ End Function
 		Dim rett As Integer
 		Dim a As Integer
 		Dim reta As Integer
-		ret = CreateFile(Fname, WRITE_OWNER, FILE_SHARE_READ, 0, OPEN_EXISTING, 0, 0)
+		ret = CreateFile(Fname, GENERIC_READ, FILE_SHARE_READ, 0, OPEN_EXISTING, 0, 0)
 		rett = GetFileSize(ret, reta)
 		reta = CloseHandle(ret)
 		GetRegSize = rett
