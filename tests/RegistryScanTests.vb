@@ -184,6 +184,29 @@ Public Class RegistryScanTests
     End Sub
 
     <Fact>
+    Public Sub RepairOfAComServerKeepsAClassThatStillHasAShellExtension()
+        UiThread.Run(Sub()
+                         Seed()
+                         Dim sClass As String = "CLSID\{" & N & "com}"
+                         Using k As RegistryKey = Registry.ClassesRoot.CreateSubKey(sClass & "\shellex")
+                             k.SetValue("x", "y")
+                         End Using
+                         Try
+                             Dim f As Form1 = Scan()
+                             CheckOnly(f, "{" & N & "com}")
+                             f.TabControl1.SelectedIndex = 0
+                             f.ToolStripButton1.PerformClick()
+                             Assert.Null(Registry.ClassesRoot.OpenSubKey(sClass & "\InprocServer32"))
+                             Assert.NotNull(Registry.ClassesRoot.OpenSubKey(sClass & "\shellex"))
+                             If File.Exists(vBackUPpath) Then File.Delete(vBackUPpath)
+                         Finally
+                             Registry.ClassesRoot.DeleteSubKeyTree(sClass, False)
+                             Unseed()
+                         End Try
+                     End Sub)
+    End Sub
+
+    <Fact>
     Public Sub FileTypeFindingIsListedButNotDeletedWhileUnregistered()
         UiThread.Run(Sub()
                          Seed()
@@ -241,6 +264,8 @@ Public Class RegistryScanTests
                          If Saved IsNot Nothing Then File.Delete(sFile)
                          Dim sPath As String = "C:\" & N & "keep\file.tmp"
                          Dim F7 As Form7 = Nothing
+                         Dim OldChecks() As String = CType(ScanFileTypeCheck.Clone, String())
+                         Dim OldLoad As Integer = AppLoadComplete
                          Try
                              ' Form14's files-and-folders button: type 1, then the window.
                              CurentIgnoreType = 1
@@ -255,12 +280,18 @@ Public Class RegistryScanTests
                              F7.Show()
                              Assert.Equal(1, F7.ListView1.Items.Count)
                              Assert.Equal(sPath, F7.ListView1.Items(0).Text)
+                             ' Ticking a path to delete it leaves the disk cleaner's file types (*.tmp off) alone.
+                             ScanFileTypeCheck(0) = "0"
+                             AppLoadComplete = 7
                              F7.ListView1.Items(0).Checked = True
+                             Assert.Equal("0", ScanFileTypeCheck(0))
                              F7.ToolStripButton1.PerformClick()
                              Assert.Equal(0, F7.ListView1.Items.Count)
                              Assert.False(File.Exists(sFile))
                          Finally
                              If F7 IsNot Nothing Then F7.Dispose()
+                             ScanFileTypeCheck = OldChecks
+                             AppLoadComplete = OldLoad
                              If Saved IsNot Nothing Then File.WriteAllText(sFile, Saved)
                          End Try
                      End Sub)
