@@ -20,9 +20,9 @@ Partial Public Class Form1
         Dim Perr As Integer = 0
 
         ' Both assignments belong to the single-line If, so they only happen when iAm is False.
-        ' Substring(17) drops the 17 characters of "HKEY_CLASSES_ROOT". For example,
-        ' "HKEY_CLASSES_ROOT\CLSID\{x}" becomes "\CLSID\{x}". If SKey is shorter than 17
-        ' characters, Substring throws and SKey keeps its passed value.
+        ' Substring(17) drops the 17 characters of "Software\Classes\", the per-user classes the
+        ' scan reads then. For example, "Software\Classes\CLSID\{x}" becomes "CLSID\{x}". If SKey
+        ' is shorter than 17 characters, Substring throws and SKey keeps its passed value.
         If iAm = False Then RootKey = "HKEY_CLASSES_ROOT" : SKey = SKey.Substring(17)
         ' Reset on each call because the flag gates the later block of Case 1, and a value left
         ' over from the previous entry would skip those checks. Branches that confirm a target, or

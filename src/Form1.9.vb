@@ -87,10 +87,10 @@ Partial Public Class Form1
         Dim rTurn As Integer = 0
         If iAm = False Then
             RootKey = ("HKEY_CLASSES_ROOT")
-            ' When iAm is False, SKey is expected to carry the hive name. Its first 17 characters,
-            ' the length of "HKEY_CLASSES_ROOT", are cut off and RootKey is reset, so listed paths
-            ' always use that hive. If SKey is shorter, Substring throws, the statement is skipped
-            ' under On Error Resume Next, and SKey stays as passed.
+            ' When iAm is False, SKey is a key under HKCU\Software\Classes. Its first 17 characters,
+            ' the length of "Software\Classes\", are cut off and RootKey is reset, so listed paths
+            ' always use HKEY_CLASSES_ROOT. If SKey is shorter, Substring throws, the statement is
+            ' skipped under On Error Resume Next, and SKey stays as passed.
             SKey = SKey.Substring(17)
         End If
         Select Case CurrentSubScan1
