@@ -182,7 +182,7 @@ Partial Public Class Form1
         GetSettings()
         Button15.Top = 245
         Form1_Resize(sender, e)
-        Module1.AppLoadComplete = 7
+        Module1.AppLoadComplete = LoadAppsTask.LoadSmRules
         SetCTRL(TabControl1.SelectedIndex)
 
         If LCase(Trim(Command())) = "-message" Then

@@ -546,7 +546,7 @@ Partial Public Class Form1
     End Sub
     Private Function UninstalllCheckSel() As Boolean
         ' Selection is ignored until loading has finished and the uninstall tab is showing.
-        If AppLoadComplete <> 7 Then Exit Function
+        If AppLoadComplete <> LoadAppsTask.LoadSmRules Then Exit Function
         If TabControl1.SelectedIndex <> 5 Then Exit Function
         If ListView5.SelectedItems.Count = 1 Then
             Label31.Text = ListView5.SelectedItems(0).Text
@@ -642,7 +642,7 @@ Partial Public Class Form1
     End Sub
 
     Private Sub WorkUnistalShow()
-        If AppLoadComplete <> 7 Then Exit Sub
+        If AppLoadComplete <> LoadAppsTask.LoadSmRules Then Exit Sub
         ' Each of the four checkbox combinations selects a mode (1, 0, 2 or 3). After the filter
         ' is applied, the list is sorted by column 0 with EnableReverceList set to 1 for that one
         ' call only.

@@ -175,7 +175,7 @@ Partial Public Class Form1
     Private Sub TabControl1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles TabControl1.Click
         ' Clicks are ignored while StopTabW is True and until AppLoadComplete reaches 7.
         If StopTabW = True Then Exit Sub
-        If AppLoadComplete <> 7 Then Exit Sub
+        If AppLoadComplete <> LoadAppsTask.LoadSmRules Then Exit Sub
         PreTabView = CurrentTabView
         ' Each case below overwrites this value. Tab 3 gives 30, tab 4 gives 4, tab 5 gives 5 and
         ' tab 6 gives 6.

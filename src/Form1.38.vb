@@ -253,7 +253,7 @@ Partial Public Class Form1
     ''' </summary>
     Private Sub TabControl1_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TabControl1.SelectedIndexChanged
         If StopTabW = True Then Exit Sub
-        If AppLoadComplete <> 7 Then Exit Sub
+        If AppLoadComplete <> LoadAppsTask.LoadSmRules Then Exit Sub
         SetCTRL(TabControl1.SelectedIndex)
     End Sub
 

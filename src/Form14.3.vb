@@ -370,7 +370,7 @@ Partial Public Class Form14
 
         ' Runs only after the application has fully loaded (AppLoadComplete = 7) and this form has
         ' finished filling its controls.
-        If Not (AppLoadComplete = 7) Then Exit Sub
+        If Not (AppLoadComplete = LoadAppsTask.LoadSmRules) Then Exit Sub
         If LoadCopleteV = 1 Then
 
             CurLang = ComboBox6.Items(ComboBox6.SelectedIndex).ToString
@@ -402,7 +402,7 @@ Partial Public Class Form14
             End If
 
 
-            AppLoadComplete = 7
+            AppLoadComplete = LoadAppsTask.LoadSmRules
             Iniwork.writeINI(AppPath(False) & ConfPatch, "Language", "Name", ComboBox6.Items(ComboBox6.SelectedIndex).ToString, False)
 
             SettingAPP(0) = ComboBox6.Items(ComboBox6.SelectedIndex).ToString
@@ -572,7 +572,7 @@ Partial Public Class Form14
 
     Private Sub ComboBox7_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox7.SelectedIndexChanged
         If LoadCopleteV = 0 Then Exit Sub
-        If AppLoadComplete = 7 Then
+        If AppLoadComplete = LoadAppsTask.LoadSmRules Then
             ' The INI file stores the zero-based index, while CountCore is one more: index 3 is
             ' saved as "3" and gives CountCore 4. The write is skipped while AppLoadComplete is
             ' not 7, but CountCore and SettingAPP(20) are still updated.

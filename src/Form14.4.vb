@@ -56,13 +56,13 @@ Partial Public Class Form14
             If LinkLabel6.Visible = False Then
                 ' Writes also wait for AppLoadComplete = 7. Otherwise the initial value set during
                 ' loading would be saved back.
-                If AppLoadComplete = 7 Then
+                If AppLoadComplete = LoadAppsTask.LoadSmRules Then
                     SettingAPP(33) = NumericUpDown1.Value.ToString
                     ' The decimal value is stored as text, for example "5".
                     writeINI(AppPath(False) & ConfPatch, "OneClick", "SecToADel", NumericUpDown1.Value.ToString, False)
                 End If
             Else
-                If AppLoadComplete = 7 Then
+                If AppLoadComplete = LoadAppsTask.LoadSmRules Then
                     SettingAPP(61) = NumericUpDown1.Value.ToString
                     writeINI(AppPath(False) & ConfPatch, "Schedule", "SecToADel", NumericUpDown1.Value.ToString, False)
                 End If
@@ -103,12 +103,12 @@ Partial Public Class Form14
     Private Sub NumericUpDown2_ValueChanged(sender As System.Object, e As System.EventArgs) Handles NumericUpDown2.ValueChanged
         If LoadCopleteV = 1 Then
             If LinkLabel6.Visible = False Then
-                If AppLoadComplete = 7 Then
+                If AppLoadComplete = LoadAppsTask.LoadSmRules Then
                     SettingAPP(34) = NumericUpDown2.Value.ToString
                     writeINI(AppPath(False) & ConfPatch, "OneClick", "MaxReScan", NumericUpDown2.Value.ToString, False)
                 End If
             Else
-                If AppLoadComplete = 7 Then
+                If AppLoadComplete = LoadAppsTask.LoadSmRules Then
                     SettingAPP(62) = NumericUpDown2.Value.ToString
                     writeINI(AppPath(False) & ConfPatch, "Schedule", "MaxReScan", NumericUpDown2.Value.ToString, False)
                 End If
@@ -123,7 +123,7 @@ Partial Public Class Form14
     ''' </summary>
     Private Sub ListView8_ItemCheck(sender As Object, e As System.Windows.Forms.ItemCheckEventArgs) Handles ListView8.ItemCheck
         If LoadCopleteV = 0 Then Exit Sub
-        If AppLoadComplete = 7 Then
+        If AppLoadComplete = LoadAppsTask.LoadSmRules Then
             writeINI(AppPath(False) & ConfPatch, "History", e.Index.ToString, e.NewValue, False)
             ScanHistoryCheck(e.Index) = e.NewValue
         End If
@@ -428,7 +428,7 @@ Partial Public Class Form14
 
     Private Sub ComboBox3_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles ComboBox3.SelectedIndexChanged
         If LoadCopleteV = 1 Then
-            If AppLoadComplete = 7 Then
+            If AppLoadComplete = LoadAppsTask.LoadSmRules Then
                 ' The test is the reverse of the other handlers: Visible means Schedule. Note that
                 ' the OneClick key is SearchType, not ScanMode.
                 If LinkLabel6.Visible Then

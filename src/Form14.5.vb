@@ -122,7 +122,7 @@ Partial Public Class Form14
     End Sub
 
     Private Sub TreeView1_AfterCheck(ByVal sender As System.Object, ByVal e As System.Windows.Forms.TreeViewEventArgs) Handles TreeView1.AfterCheck
-        If AppLoadComplete <> 7 Then Exit Sub
+        If AppLoadComplete <> LoadAppsTask.LoadSmRules Then Exit Sub
         If LoadCopleteV <> 1 Then Exit Sub
         ' Nodes whose Name contains "FromDB" belong to the application database; all others are
         ' drive locations.

@@ -428,7 +428,7 @@ return1:
         Handles ListView1.ItemCheck
         On Error Resume Next
         ' Changes are saved only when AppLoadComplete equals 7.
-        If AppLoadComplete <> 7 Then Exit Sub
+        If AppLoadComplete <> LoadAppsTask.LoadSmRules Then Exit Sub
         If CurentIgnoreType <> 2 Then Exit Sub
         ' ItemCheck fires before the state changes, so e.NewValue is stored rather than Checked.
         If e.Index <= 7 Then

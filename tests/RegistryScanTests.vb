@@ -282,7 +282,7 @@ Public Class RegistryScanTests
                              Assert.Equal(sPath, F7.ListView1.Items(0).Text)
                              ' Ticking a path to delete it leaves the disk cleaner's file types (*.tmp off) alone.
                              ScanFileTypeCheck(0) = "0"
-                             AppLoadComplete = 7
+                             AppLoadComplete = LoadAppsTask.LoadSmRules
                              F7.ListView1.Items(0).Checked = True
                              Assert.Equal("0", ScanFileTypeCheck(0))
                              F7.ToolStripButton1.PerformClick()

@@ -120,7 +120,7 @@ Public Class SettingsTests
                                  f.GetSetting(0)
                                  Assert.Equal("English [Default]", f.ComboBox6.Items(0))
                                  Assert.Contains(sName, LanguageList)
-                                 AppLoadComplete = 7
+                                 AppLoadComplete = LoadAppsTask.LoadSmRules
                                  f.ComboBox6.SelectedIndex = f.ComboBox6.Items.IndexOf(sName)
                                  Assert.Equal(sName & ".lng", CurLang)
                                  Assert.Equal("Relabelled by the test", f.LinkLabel5.Text)
