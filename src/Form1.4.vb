@@ -118,7 +118,7 @@ Partial Public Class Form1
         Dim i, kk, k As Integer
         Dim CArrReimport(), d(), dd() As String
         Dim incb As Integer = 0
-        Dim filePath As Icon = Nothing
+        Dim backupIcon As Icon = Nothing
         fl2 = New System.IO.StreamReader(AppPath(False) & "Backup\StartUP Manager.Backup")
         ' Split with vbNewLine as the separator splits on its first character only, the carriage
         ' return. Every line after the first keeps a leading line feed, which is why the
@@ -150,11 +150,11 @@ Partial Public Class Form1
                     If d(4) = "1" Then
 
                         If InitFileEX(CorectStr(d(2))) Then
-                            filePath = Nothing
-                            filePath = Icon.ExtractAssociatedIcon(CorectStr(d(2)))
-                            If filePath IsNot Nothing Then
-                                ImageList5ForSrartUp.Images.Add(filePath.ToBitmap)
-                                filePath.Dispose()
+                            backupIcon = Nothing
+                            backupIcon = Icon.ExtractAssociatedIcon(CorectStr(d(2)))
+                            If backupIcon IsNot Nothing Then
+                                ImageList5ForSrartUp.Images.Add(backupIcon.ToBitmap)
+                                backupIcon.Dispose()
                             Else
                                 ImageList5ForSrartUp.Images.Add(ImageList2.Images(0))
                             End If
