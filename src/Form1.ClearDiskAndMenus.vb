@@ -100,12 +100,12 @@ Partial Public Class Form1
                 ' The three totals follow the rows removed from the list; a path still on disk
                 ' keeps its row and its size.
                 If Not blnNotDeleted Then
-                DiskClrAllsize -= Val(ListView9.Items(intDel).Tag)
-                DiskClrAllSelSize -= Val(ListView9.Items(intDel).Tag)
-                AllSizeF -= Val(ListView9.Items(intDel).Tag)
+                    DiskClrAllsize -= Val(ListView9.Items(intDel).Tag)
+                    DiskClrAllSelSize -= Val(ListView9.Items(intDel).Tag)
+                    AllSizeF -= Val(ListView9.Items(intDel).Tag)
 
-                ' The row is removed only after its Tag has been read for the totals above.
-                ListView9.Items.RemoveAt(intDel)
+                    ' The row is removed only after its Tag has been read for the totals above.
+                    ListView9.Items.RemoveAt(intDel)
                 End If
                 ProgressBar6.Value = ProgressBar6.Value + 1
                 ProgressBSleep = ProgressBSleep + 1
