@@ -126,9 +126,9 @@ Partial Public Class Form14
                 If ComboBox7.Items.Count <= 0 Then ComboBox7.Items.Add("1")
 
                 ' Setting 20 is used directly as the list index, not as the text. A value of 3
-                ' selects index 3, whose text is " 4". Values outside 1 to 7, or past the last
-                ' entry, fall back to index 0.
-                If Val(SettingAPP(20)) > 0 And Val(SettingAPP(20)) < 8 And Val(SettingAPP(20)) < ComboBox7.Items.Count Then
+                ' selects index 3, whose text is " 4". Values below 1 or past the last entry (at most
+                ' index 7) fall back to index 0.
+                If Val(SettingAPP(20)) > 0 And Val(SettingAPP(20)) < ComboBox7.Items.Count Then
                     ComboBox7.SelectedIndex = Val(SettingAPP(20))
                 Else
                     ComboBox7.SelectedIndex = 0
